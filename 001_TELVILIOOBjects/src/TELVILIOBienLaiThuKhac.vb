@@ -89,11 +89,9 @@ Public Class TELVILIOBienLaiThuKhac
     End Property
 
     ''' <summary>
-    ''' The property is exposed as Date? but stored in a plain Date field. The getter therefore
-    ''' never returns Nothing, and an unset value reads as DateTime.MinValue. The setter needs a
-    ''' value, because an empty Date? cannot convert to the Date field.
+    ''' Reads Nothing until set.
     ''' </summary>
-    Private _Ngay_thu As Date
+    Private _Ngay_thu As Date?
     Public Property Ngay_thu() As Date?
         Get
             Return Me._Ngay_thu

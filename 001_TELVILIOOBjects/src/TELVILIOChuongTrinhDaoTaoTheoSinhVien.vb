@@ -1,3 +1,7 @@
+''' <summary>
+''' Keeps TELVILIODanhSachSinhVien entries in an untyped ArrayList. Add and the indexers accept Nothing and
+''' duplicates without checking.
+''' </summary>
 Public Class TELVILIOChuongTrinhDaoTaoTheoSinhVien
     Inherits TELVILIODanhSachSinhVien
 
@@ -5,7 +9,10 @@ Public Class TELVILIOChuongTrinhDaoTaoTheoSinhVien
     ''' An untyped ArrayList, but Add and the indexer setter take only TELVILIODanhSachSinhVien, so
     ''' the getter's cast holds.
     ''' </summary>
-    Private mChuongTrinhDaoTaoTheoSinhVien As New ArrayList
+    Private mChuongTrinhDaoTaoTheoSinhVien As ArrayList
+    Public Sub New()
+        mChuongTrinhDaoTaoTheoSinhVien = New ArrayList
+    End Sub
 
     Public Sub Add(l As TELVILIODanhSachSinhVien)
         Me.mChuongTrinhDaoTaoTheoSinhVien.Add(l)
@@ -30,6 +37,18 @@ Public Class TELVILIOChuongTrinhDaoTaoTheoSinhVien
         End Get
         Set(value As TELVILIODanhSachSinhVien)
             Me.mChuongTrinhDaoTaoTheoSinhVien.Item(idx) = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The same entries as r, under the name that the other version of this class gave its indexer.
+    ''' </summary>
+    Public Property Item(ByVal idx As Integer) As TELVILIODanhSachSinhVien
+        Get
+            Return r(idx)
+        End Get
+        Set(ByVal Value As TELVILIODanhSachSinhVien)
+            r(idx) = Value
         End Set
     End Property
 

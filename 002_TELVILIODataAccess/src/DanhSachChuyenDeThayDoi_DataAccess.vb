@@ -8,7 +8,7 @@ Imports TELVILIO.Objects
 ''' rethrown to the caller.
 ''' </summary>
 Public Class DanhSachChuyenDeThayDoi_DataAccess
-    Public Function DanhSachChuyenDeThayDoi_Insert(obj As TELVILIODanhSachChuyenDeThayDoi) As Integer
+    Public Function DanhSachChuyenDeThayDoi_Insert(obj As TELVILIODanhSachDeTaiThayDoi) As Integer
         Try
             Dim obSelect As Integer
             Return obSelect
