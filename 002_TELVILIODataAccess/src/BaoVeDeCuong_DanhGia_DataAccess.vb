@@ -102,6 +102,10 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
     Public Function BaoVeDeCuong_DanhGia_HoiDongKin_Insert(obj As TELVILIOBaoVeDeCuong_DanhGia) As Integer
         Try
             Dim arr(3) As SqlParameter
+            arr(0) = New SqlParameter("@ID_y_tuong_hoi_dong_de_cuong", obj.ID_y_tuong_hoi_dong_de_cuong)
+            arr(1) = New SqlParameter("@Danh_gia_cb1", obj.Danh_gia_cb1)
+            arr(2) = New SqlParameter("@Ket_luan_hoi_dong", obj.Ket_luan_hoi_dong)
+            arr(3) = New SqlParameter("@Y_kien_hoi_dong", obj.Y_kien_hoi_dong)
             Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Insert", arr)
             Return ds
         Catch ex As Exception
@@ -111,6 +115,11 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
     Public Function BaoVeDeCuong_DanhGia_HoiDongKin_Update(obj As TELVILIOBaoVeDeCuong_DanhGia) As Integer
         Try
             Dim arr(4) As SqlParameter
+            arr(0) = New SqlParameter("@ID_hoi_dong_danh_gia_de_cuong", obj.ID_hoi_dong_danh_gia_de_cuong)
+            arr(1) = New SqlParameter("@ID_y_tuong_hoi_dong_de_cuong", obj.ID_y_tuong_hoi_dong_de_cuong)
+            arr(2) = New SqlParameter("@Danh_gia_cb1", obj.Danh_gia_cb1)
+            arr(3) = New SqlParameter("@Ket_luan_hoi_dong", obj.Ket_luan_hoi_dong)
+            arr(4) = New SqlParameter("@Y_kien_hoi_dong", obj.Y_kien_hoi_dong)
             Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Update", arr)
             Return ds
         Catch ex As Exception

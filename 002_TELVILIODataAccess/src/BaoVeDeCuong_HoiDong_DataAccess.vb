@@ -195,6 +195,21 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
     Public Function BaoVeDeCuong_HoiDongKin_Insert(ByVal obj As TELVILIOBaoVeDeCuong_HoiDong) As Integer
         Try
             Dim arr(14) As SqlParameter
+            arr(0) = New SqlParameter("@ID_luan_an_y_tuong", obj.ID_luan_an_y_tuong)
+            arr(1) = New SqlParameter("@Lan_bao_ve", obj.Lan_bao_ve)
+            arr(2) = New SqlParameter("@So_quyet_dinh", obj.So_quyet_dinh)
+            arr(3) = New SqlParameter("@Ngay_quyet_dinh", obj.Ngay_quyet_dinh)
+            arr(4) = New SqlParameter("@File_dinh_kem", obj.File_dinh_kem)
+            arr(5) = New SqlParameter("@Ma_cb1", obj.Ma_cb1)
+            arr(6) = New SqlParameter("@ID_chuc_danh_cb1", obj.ID_chuc_danh_cb1)
+            arr(7) = New SqlParameter("@Ma_cb2", obj.Ma_cb2)
+            arr(8) = New SqlParameter("@ID_chuc_danh_cb2", obj.ID_chuc_danh_cb2)
+            arr(9) = New SqlParameter("@Ma_cb3", obj.Ma_cb3)
+            arr(10) = New SqlParameter("@ID_chuc_danh_cb3", obj.ID_chuc_danh_cb3)
+            arr(11) = New SqlParameter("@Ma_cb4", obj.Ma_cb4)
+            arr(12) = New SqlParameter("@ID_chuc_danh_cb4", obj.ID_chuc_danh_cb4)
+            arr(13) = New SqlParameter("@Ma_cb5", obj.Ma_cb5)
+            arr(14) = New SqlParameter("@ID_chuc_danh_cb5", obj.ID_chuc_danh_cb5)
             Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDongKin_Insert", arr)
             Return ds
         Catch ex As Exception
@@ -204,6 +219,22 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
     Public Function BaoVeDeCuong_HoiDongKin_Update(ByVal obj As TELVILIOBaoVeDeCuong_HoiDong) As Integer
         Try
             Dim arr(15) As SqlParameter
+            arr(0) = New SqlParameter("@ID_y_tuong_hoi_dong_de_cuong", obj.ID_y_tuong_hoi_dong_de_cuong)
+            arr(1) = New SqlParameter("@ID_luan_an_y_tuong", obj.ID_luan_an_y_tuong)
+            arr(2) = New SqlParameter("@Lan_bao_ve", obj.Lan_bao_ve)
+            arr(3) = New SqlParameter("@So_quyet_dinh", obj.So_quyet_dinh)
+            arr(4) = New SqlParameter("@Ngay_quyet_dinh", obj.Ngay_quyet_dinh)
+            arr(5) = New SqlParameter("@File_dinh_kem", obj.File_dinh_kem)
+            arr(6) = New SqlParameter("@Ma_cb1", obj.Ma_cb1)
+            arr(7) = New SqlParameter("@ID_chuc_danh_cb1", obj.ID_chuc_danh_cb1)
+            arr(8) = New SqlParameter("@Ma_cb2", obj.Ma_cb2)
+            arr(9) = New SqlParameter("@ID_chuc_danh_cb2", obj.ID_chuc_danh_cb2)
+            arr(10) = New SqlParameter("@Ma_cb3", obj.Ma_cb3)
+            arr(11) = New SqlParameter("@ID_chuc_danh_cb3", obj.ID_chuc_danh_cb3)
+            arr(12) = New SqlParameter("@Ma_cb4", obj.Ma_cb4)
+            arr(13) = New SqlParameter("@ID_chuc_danh_cb4", obj.ID_chuc_danh_cb4)
+            arr(14) = New SqlParameter("@Ma_cb5", obj.Ma_cb5)
+            arr(15) = New SqlParameter("@ID_chuc_danh_cb5", obj.ID_chuc_danh_cb5)
             Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDongKin_Update", arr)
             Return ds
         Catch ex As Exception
