@@ -1,0 +1,159 @@
+-- DanhSachHoiThaoCapTruong_DataAccess.vb, DanhSachHoiThaoCapKhoa_DataAccess.vb, BaoVeDeCuong_HoiDong_DataAccess.vb, BaoVeDeCuong_DanhGia_DataAccess.vb
+CREATE TABLE STU_HoSoSinhVien (
+    ID_sv int IDENTITY(1,1) PRIMARY KEY,
+    Ma_sv nvarchar(20),
+    Ho_ten nvarchar(100),
+    ID_lop int
+);
+GO
+CREATE TABLE STU_Lop (
+    ID_lop int IDENTITY(1,1) PRIMARY KEY,
+    Ten_lop nvarchar(100)
+);
+GO
+CREATE TABLE PLAN_CanBo (
+    ID_cb int IDENTITY(1,1) PRIMARY KEY,
+    Ma_cb nvarchar(20),
+    Ho_ten nvarchar(100)
+);
+GO
+CREATE TABLE SDH_DeTai (
+    ID_de_tai int IDENTITY(1,1) PRIMARY KEY,
+    Ten_de_tai nvarchar(500),
+    ID_sv int
+);
+GO
+CREATE TABLE SDH_DanhSachHoiThaoCapTruong (
+    ID_hoi_thao int IDENTITY(1,1) PRIMARY KEY,
+    ID_de_tai int,
+    Lan int,
+    Thoi_gian datetime,
+    Ten_hoi_thao nvarchar(500),
+    Danh_gia int
+);
+GO
+CREATE TABLE SDH_DanhSachHoiThaoCapTruongChiTiet (
+    ID_hoi_thao_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    ID_hoi_thao int,
+    ID_chuc_danh int,
+    IsVang_mat bit,
+    Ma_cb nvarchar(20)
+);
+GO
+CREATE TABLE SDH_DanhSachHoiThaoCapKhoa (
+    ID_hoi_thao int IDENTITY(1,1) PRIMARY KEY,
+    ID_de_tai int,
+    Lan int,
+    Thoi_gian datetime,
+    Ten_hoi_thao nvarchar(500),
+    Danh_gia int,
+    Noi_dung nvarchar(max)
+);
+GO
+CREATE TABLE SDH_DanhSachHoiThaoCapKhoaChiTiet (
+    ID_hoi_thao_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    ID_hoi_thao int,
+    ID_chuc_danh int,
+    IsVang_mat bit,
+    Ma_cb nvarchar(20)
+);
+GO
+CREATE TABLE NCS_LuanAnDangKyYTuong (
+    ID_luan_an_y_tuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Ten_luan_an_VN nvarchar(500)
+);
+GO
+CREATE TABLE NCS_BaoVeDeCuong_HoiDong (
+    ID_y_tuong_hoi_dong_de_cuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_luan_an_y_tuong int,
+    Lan_bao_ve int,
+    So_quyet_dinh nvarchar(50),
+    Ngay_quyet_dinh datetime,
+    File_dinh_kem nvarchar(500),
+    Ma_cb1 nvarchar(20),
+    Ho_ten_cb1 nvarchar(100),
+    Don_vi_cb1 nvarchar(200),
+    SDT_cb1 nvarchar(20),
+    Email_cb1 nvarchar(100),
+    ID_chuc_danh_cb1 int,
+    Ngan_hang_cb1 nvarchar(100),
+    So_tai_khoan_cb1 nvarchar(50),
+    Ma_so_thue_cb1 nvarchar(50),
+    Ma_cb2 nvarchar(20),
+    Ho_ten_cb2 nvarchar(100),
+    Don_vi_cb2 nvarchar(200),
+    SDT_cb2 nvarchar(20),
+    Email_cb2 nvarchar(100),
+    ID_chuc_danh_cb2 int,
+    Ngan_hang_cb2 nvarchar(100),
+    So_tai_khoan_cb2 nvarchar(50),
+    Ma_so_thue_cb2 nvarchar(50),
+    Ma_cb3 nvarchar(20),
+    Ho_ten_cb3 nvarchar(100),
+    Don_vi_cb3 nvarchar(200),
+    SDT_cb3 nvarchar(20),
+    Email_cb3 nvarchar(100),
+    ID_chuc_danh_cb3 int,
+    Ngan_hang_cb3 nvarchar(100),
+    So_tai_khoan_cb3 nvarchar(50),
+    Ma_so_thue_cb3 nvarchar(50),
+    Ma_cb4 nvarchar(20),
+    Ho_ten_cb4 nvarchar(100),
+    Don_vi_cb4 nvarchar(200),
+    SDT_cb4 nvarchar(20),
+    Email_cb4 nvarchar(100),
+    ID_chuc_danh_cb4 int,
+    Ngan_hang_cb4 nvarchar(100),
+    So_tai_khoan_cb4 nvarchar(50),
+    Ma_so_thue_cb4 nvarchar(50),
+    Ma_cb5 nvarchar(20),
+    Ho_ten_cb5 nvarchar(100),
+    Don_vi_cb5 nvarchar(200),
+    SDT_cb5 nvarchar(20),
+    Email_cb5 nvarchar(100),
+    ID_chuc_danh_cb5 int,
+    Ngan_hang_cb5 nvarchar(100),
+    So_tai_khoan_cb5 nvarchar(50),
+    Ma_so_thue_cb5 nvarchar(50)
+);
+GO
+CREATE TABLE NCS_BaoVeDeCuong_HoiDongKin (
+    ID_y_tuong_hoi_dong_de_cuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_luan_an_y_tuong int,
+    Lan_bao_ve int,
+    So_quyet_dinh nvarchar(50),
+    Ngay_quyet_dinh datetime,
+    File_dinh_kem nvarchar(500),
+    Ma_cb1 nvarchar(20),
+    ID_chuc_danh_cb1 int,
+    Ma_cb2 nvarchar(20),
+    ID_chuc_danh_cb2 int,
+    Ma_cb3 nvarchar(20),
+    ID_chuc_danh_cb3 int,
+    Ma_cb4 nvarchar(20),
+    ID_chuc_danh_cb4 int,
+    Ma_cb5 nvarchar(20),
+    ID_chuc_danh_cb5 int
+);
+GO
+CREATE TABLE NCS_BaoVeDeCuong_DanhGia (
+    ID_hoi_dong_danh_gia_de_cuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_y_tuong_hoi_dong_de_cuong int,
+    Danh_gia_cb1 bit,
+    Danh_gia_cb2 bit,
+    Danh_gia_cb3 bit,
+    Danh_gia_cb4 bit,
+    Danh_gia_cb5 bit,
+    Ket_luan_hoi_dong bit,
+    Y_kien_hoi_dong nvarchar(max)
+);
+GO
+CREATE TABLE NCS_BaoVeDeCuong_DanhGia_HoiDongKin (
+    ID_hoi_dong_danh_gia_de_cuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_y_tuong_hoi_dong_de_cuong int,
+    Danh_gia_cb1 bit,
+    Ket_luan_hoi_dong bit,
+    Y_kien_hoi_dong nvarchar(max)
+);
+GO
