@@ -3,7 +3,8 @@
 -- STU_HoSoSinhVien_SelectOne is called by GoiNhapHoc_New_DataAccess only.
 -- Admitted students are the rows of STU_HoSoSinhVien of an intake year (Nam_nhap_hoc); the desk marks
 -- them registered (Dang_ky_hoc) and enrolled (Da_nhap_truong). A year or ID_sv that a caller sends as
--- text is declared int here: SQL Server converts it.
+-- text is declared int here: SQL Server converts it. An insert that finds its row already there inserts
+-- nothing and answers 0.
 CREATE PROCEDURE STU_Load_DanhSach_NhapHoc_GNH
     @Nam_nhap_hoc int = NULL
 AS
@@ -120,7 +121,7 @@ BEGIN
     SELECT @ID_sv, @ID_lop, @Mat_khau, @Active, @Da_tot_nghiep, @Ngoai_ngan_sach
     WHERE @ID_sv IS NOT NULL
         AND NOT EXISTS (SELECT 1 FROM STU_DanhSach WHERE ID_sv = @ID_sv AND ID_lop = @ID_lop);
-    SELECT SCOPE_IDENTITY();
+    SELECT CASE WHEN @@ROWCOUNT > 0 THEN SCOPE_IDENTITY() ELSE 0 END;
 END
 GO
 CREATE PROCEDURE STU_Update_GoiNhapHoc_GNH
@@ -176,7 +177,7 @@ BEGIN
     SELECT @ID_sv, @ID_giay_to, @Ghi_chu_nop, @Ghi_chu_tra, @Da_tra, @Ngay_tra, @Ban_chinh, @Ban_sao
     WHERE @ID_sv IS NOT NULL
         AND NOT EXISTS (SELECT 1 FROM STU_HoSoNop WHERE ID_sv = @ID_sv AND ID_giay_to = @ID_giay_to);
-    SELECT SCOPE_IDENTITY();
+    SELECT CASE WHEN @@ROWCOUNT > 0 THEN SCOPE_IDENTITY() ELSE 0 END;
 END
 GO
 CREATE PROCEDURE STU_HoSoNop_Update_GNH
@@ -297,10 +298,11 @@ CREATE PROCEDURE STU_Load_GiayTo_InGiayBaoTrungTuyen
     @Id_he int
 AS
 BEGIN
-    SELECT ID_giay_to, Ma_giay_to, Ten_giay_to, Sap_xep
-    FROM dmGiayTo
-    WHERE Phai_nop = 1
-    ORDER BY Sap_xep, ID_giay_to;
+    SELECT g.ID_giay_to, g.Ma_giay_to, g.Ten_giay_to, g.Sap_xep
+    FROM dmGiayTo g
+    WHERE EXISTS (SELECT 1 FROM GiayToNamHe n
+        WHERE n.ID_giay_to = g.ID_giay_to AND n.Nam_nhap_hoc = @Nam_nhap_hoc AND n.ID_he = @Id_he)
+    ORDER BY g.Sap_xep, g.ID_giay_to;
 END
 GO
 CREATE PROCEDURE STU_Load_KhoanNop_InGiayBaoTrungTuyen
@@ -413,6 +415,6 @@ BEGIN
         @So_thang_da_o, @Ho_ten, @Lop
     WHERE NOT EXISTS (SELECT 1 FROM STU_DanhSachSinhVienKTX
         WHERE ID_sv = @ID_sv AND Nam_hoc = @Nam_hoc AND Hoc_ky = @Ky);
-    SELECT SCOPE_IDENTITY();
+    SELECT CASE WHEN @@ROWCOUNT > 0 THEN SCOPE_IDENTITY() ELSE 0 END;
 END
 GO
