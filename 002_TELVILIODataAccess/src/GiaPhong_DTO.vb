@@ -184,7 +184,7 @@ Public Class GiaPhong_DAL
                 Dim o_param(1) As OracleClient.OracleParameter
                 o_param(0) = New OracleClient.OracleParameter(":Thang", Thang)
                 o_param(1) = New OracleClient.OracleParameter(":Nam_Hoc", Nam_Hoc)
-                Return SelectTableSP("sp_PhongHoc_Load_List_User", o_param)
+                Return SelectTableSP("sp_GiaPhong_List", o_param)
             End If
 
         Catch ex As Exception
@@ -236,6 +236,14 @@ Public Class GiaPhong_DAL
                 s_param(5) = New SqlClient.SqlParameter("@Chi_so_nuoc", obj.Chi_so_nuoc)
                 Return ExecuteSP("STU_SoDienNuoc_KTX_INS", s_param)
             Else
+                Dim o_param(5) As OracleClient.OracleParameter
+                o_param(0) = New OracleClient.OracleParameter(":ID_phong_ktx", obj.ID_phong_ktx)
+                o_param(1) = New OracleClient.OracleParameter(":Thang", obj.Thang_nhap)
+                o_param(2) = New OracleClient.OracleParameter(":Ky", obj.Ky)
+                o_param(3) = New OracleClient.OracleParameter(":Nam_hoc", obj.Nam_hoc)
+                o_param(4) = New OracleClient.OracleParameter(":Chi_so_dien", obj.Chi_so_dien)
+                o_param(5) = New OracleClient.OracleParameter(":Chi_so_nuoc", obj.Chi_so_nuoc)
+                Return ExecuteSP("STU_SoDienNuoc_KTX_INS", o_param)
             End If
         Catch ex As Exception
             Throw ex
@@ -256,6 +264,15 @@ Public Class GiaPhong_DAL
                 s_param(6) = New SqlClient.SqlParameter("@ID_Dien_Nuoc", obj.ID_DienNuoc)
                 Return ExecuteSP("STU_SoDienNuoc_KTX_UPD", s_param)
             Else
+                Dim o_param(6) As OracleClient.OracleParameter
+                o_param(0) = New OracleClient.OracleParameter(":ID_phong_ktx", obj.ID_phong_ktx)
+                o_param(1) = New OracleClient.OracleParameter(":Thang", obj.Thang_nhap)
+                o_param(2) = New OracleClient.OracleParameter(":Ky", obj.Ky)
+                o_param(3) = New OracleClient.OracleParameter(":Nam_hoc", obj.Nam_hoc)
+                o_param(4) = New OracleClient.OracleParameter(":Chi_so_dien", obj.Chi_so_dien)
+                o_param(5) = New OracleClient.OracleParameter(":Chi_so_nuoc", obj.Chi_so_nuoc)
+                o_param(6) = New OracleClient.OracleParameter(":ID_Dien_Nuoc", obj.ID_DienNuoc)
+                Return ExecuteSP("STU_SoDienNuoc_KTX_UPD", o_param)
             End If
         Catch ex As Exception
             Throw ex

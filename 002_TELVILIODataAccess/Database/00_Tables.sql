@@ -1,0 +1,125 @@
+-- PhongHocKyTucXa_DAL, GiaPhong_DTO (DanhSachSinhVien_KTX_DataAccess, GiaPhong_DAL), BienLaiThuKhac_DataAccess
+CREATE TABLE STU_Lop (
+    ID_lop int IDENTITY(1,1) PRIMARY KEY,
+    Ten_lop nvarchar(100)
+);
+GO
+CREATE TABLE STU_HoSoSinhVien (
+    ID_sv int IDENTITY(1,1) PRIMARY KEY,
+    Ma_sv nvarchar(20),
+    Ho_ten nvarchar(100),
+    ID_lop int
+);
+GO
+CREATE TABLE KTX_PhongKyTucXa (
+    ID_phong_ktx int IDENTITY(1,1) PRIMARY KEY,
+    So_phong_ktx nvarchar(20),
+    ID_co_so int,
+    ID_nha_ktx int,
+    ID_tang int,
+    Suc_chua int,
+    Thiet_bi nvarchar(500),
+    ID_gioi_tinh int
+);
+GO
+CREATE TABLE KTX_NguoiDung_NhaKTX (
+    ID_nguoi_dung_nha int IDENTITY(1,1) PRIMARY KEY,
+    UserID int,
+    ID_nha_ktx int
+);
+GO
+CREATE TABLE KTX_XetDuyetSinhVien (
+    ID_xet_duyet int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Ngay_xet_duyet datetime
+);
+GO
+CREATE TABLE KTX_DanhSachSinhVien (
+    ID_ds int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    ID_phong_ktx int,
+    Nam_hoc nvarchar(20),
+    Hoc_ky int,
+    Ngay_nhap_phong datetime,
+    Ghi_chu_nhap_phong nvarchar(500),
+    Ngay_tra_phong datetime,
+    Ghi_chu_tra_phong nvarchar(500),
+    Dang_o_KTX bit
+);
+GO
+CREATE TABLE KTX_GiaPhong (
+    ID_Gia int IDENTITY(1,1) PRIMARY KEY,
+    ID_phong_ktx int,
+    Thang int,
+    Nam_hoc nvarchar(20),
+    Gia_phong int,
+    TienPhong_MienGiam int,
+    So_Khoi_Nuoc_MienGiam int,
+    So_Dien_MienGiam int,
+    Ghi_Chu nvarchar(500)
+);
+GO
+CREATE TABLE KTX_SoDienNuoc (
+    ID_dien_nuoc int IDENTITY(1,1) PRIMARY KEY,
+    ID_phong_ktx int,
+    Thang int,
+    Ky int,
+    Nam_hoc nvarchar(20),
+    Chi_so_dien int,
+    Chi_so_nuoc int
+);
+GO
+CREATE TABLE PLAN_PhongHoc (
+    ID_phong int IDENTITY(1,1) PRIMARY KEY,
+    ID_co_so int,
+    ID_nha int,
+    ID_tang int,
+    So_phong nvarchar(20)
+);
+GO
+CREATE TABLE KTX_BienLaiThuKhac (
+    ID_bien_lai int IDENTITY(1,1) PRIMARY KEY,
+    Hoc_ky int,
+    Nam_hoc nvarchar(20),
+    Dot_thu int,
+    Lan_thu int,
+    ID_sv int,
+    Thu_chi bit,
+    So_phieu nvarchar(50),
+    Ngay_thu datetime,
+    Noi_dung nvarchar(500),
+    So_tien int,
+    So_tien_chu nvarchar(500),
+    Ngoai_te nvarchar(20),
+    Huy_phieu bit,
+    Ghi_chu nvarchar(500),
+    Nguoi_thu nvarchar(100),
+    Printed bit,
+    Gian_thu bit,
+    so_phieu_header nvarchar(20),
+    ID_loai int,
+    Ma_don_hang int,
+    So_phieu_main int,
+    Hoc_lai int,
+    Signature nvarchar(max),
+    Hinh_thuc_thu int,
+    Nguoi_huy nvarchar(100),
+    Nguoi_sua_phieu nvarchar(100),
+    Chi_tu_hoa_don bit,
+    Hoa_don_chi nvarchar(100),
+    ID_thi_sinh int,
+    Nam_tuyen_sinh int,
+    Nhap_hoc bit,
+    Loai_thu int,
+    Trang_thai_xuat_HD bit,
+    ID_co_so int,
+    So_phieu_Group int
+);
+GO
+CREATE TABLE KTX_BienLaiThuKhacChiTiet (
+    ID_bien_lai_sub int IDENTITY(1,1) PRIMARY KEY,
+    ID_bien_lai int,
+    ID_thu_chi int,
+    So_tien int
+);
+GO
