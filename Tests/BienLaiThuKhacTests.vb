@@ -32,16 +32,16 @@ Public Class BienLaiThuKhacTests
         Dim stored = Connect.SelectTable("SELECT ID_bien_lai, So_phieu, Ngay_thu, ID_co_so, " &
             "(SELECT SUM(c.So_tien) FROM KTX_BienLaiThuKhacChiTiet c WHERE c.ID_bien_lai = b.ID_bien_lai) AS Tong " &
             "FROM KTX_BienLaiThuKhac b WHERE Nam_hoc = '2061-2062' ORDER BY ID_bien_lai")
-        Assert.Equal({"KTX-61", "KTX-62"}, stored.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("So_phieu"))).ToArray())
+        Assert.Equal({"KTX-61", "KTX-62"}, stored.Select().Select(Function(r) CStr(r("So_phieu"))).ToArray())
         Assert.Equal(New Date(2061, 9, 15), CDate(stored.Rows(0)("Ngay_thu")))
         Assert.True(IsDBNull(stored.Rows(1)("Ngay_thu")))
         Assert.True(IsDBNull(stored.Rows(1)("ID_co_so")))
-        Assert.Equal({150, 70}, stored.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("Tong"))).ToArray())
+        Assert.Equal({150, 70}, stored.Select().Select(Function(r) CInt(r("Tong"))).ToArray())
 
         Assert.Equal(1, dal.BienLaiThuKhac_Delete(b1))
         Assert.Equal(0, dal.BienLaiThuKhac_Delete(b1))
         Dim left = Connect.SelectTable("SELECT ID_bien_lai FROM KTX_BienLaiThuKhacChiTiet WHERE ID_bien_lai IN (" & b1 & ", " & b2 & ")")
-        Assert.Equal({b2}, left.Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray())
+        Assert.Equal({b2}, left.Select().Select(Function(r) CInt(r(0))).ToArray())
     End Sub
 
     <Fact>

@@ -19,17 +19,17 @@ Public Class GiaPhongTests
 
     Private Function Students(lop As Integer, ParamArray codes() As String) As Integer()
         For Each c In codes
-            fx.Seed("INSERT INTO STU_HoSoSinhVien (Ma_sv, Ho_ten, ID_lop) VALUES ('" & c & "', 'SV " & c & "', " & lop & ");")
+            fx.Seed("INSERT INTO STU_HoSoSinhVien (Ma_sv, Ho_ten, ID_lop) VALUES ('" & c & "', '" & c & "', " & lop & ");")
         Next
         Return codes.Select(Function(c) CInt(Connect.SelectTable("SELECT ID_sv FROM STU_HoSoSinhVien WHERE Ma_sv = '" & c & "'").Rows(0)(0))).ToArray()
     End Function
 
     Private Function Room(so As String) As Integer
-        Return New PhongHocKyTucXa_DAL().Insert_PhongKyTucXa(New PhongKyTucXa With {.ID_co_so = 51, .ID_nha_ktx = 1, .ID_tang = 1, .So_phong_ktx = so, .Suc_chua = 4})
+        Return New PhongHocKyTucXa_DAL().Insert_PhongKyTucXa(New PhongKyTucXa With {.ID_co_so = 51, .So_phong_ktx = so})
     End Function
 
     Private Shared Function Codes(dt As DataTable) As String()
-        Return dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Ma_sv"))).ToArray()
+        Return dt.Select().Select(Function(r) CStr(r("Ma_sv"))).ToArray()
     End Function
 
     <Fact>

@@ -73,9 +73,9 @@ Public Class PhongHocKyTucXaTests
 
         Dim filter As New PhongKyTucXa With {.ID_co_so = 43, .So_phong_ktx = "D43"}
         Dim inDorm = dal.Load_DanhSachSinhVienKyTucXa_List(filter, "2043-2044", True)
-        Assert.Equal("P43A", CStr(inDorm.Rows.Cast(Of DataRow).Single()("Ma_sv")))
+        Assert.Equal("P43A", CStr(inDorm.Select().Single()("Ma_sv")))
         Dim notIn = dal.Load_DanhSachSinhVienKyTucXa_List(New PhongKyTucXa With {.ID_co_so = 43}, "2043-2044", False)
-        Assert.Equal("P43B", CStr(notIn.Rows.Cast(Of DataRow).Single()("Ma_sv")))
+        Assert.Equal("P43B", CStr(notIn.Select().Single()("Ma_sv")))
     End Sub
 
     <Fact>
