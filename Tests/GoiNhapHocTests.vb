@@ -26,10 +26,14 @@ Public Class GoiNhapHocTests
         Return codes.Select(Function(c) CInt(dt.Select("Ma_ho_so = '" & c & "'")(0)("ID_sv"))).ToArray()
     End Function
 
-    ' Classes and rooms are kept elsewhere; seeded here.
-    Private Function NewRow(table As String, cols As String, values As String, key As String) As Integer
-        fx.Seed("INSERT INTO " & table & " (" & cols & ") VALUES (" & values & ")")
-        Return CInt(Connect.SelectTable("SELECT MAX(" & key & ") FROM " & table).Rows(0)(0))
+    ' Classes are kept elsewhere (seeded here); rooms by PhongHocKyTucXa_DAL.
+    Private Function NewClass(name As String) As Integer
+        fx.Seed("INSERT INTO STU_Lop (Ten_lop) VALUES ('" & name & "')")
+        Return CInt(Connect.SelectTable("SELECT MAX(ID_lop) FROM STU_Lop").Rows(0)(0))
+    End Function
+
+    Private Shared Function NewRoom(so As String, sucChua As Integer) As Integer
+        Return New PhongHocKyTucXa_DAL().Insert_PhongKyTucXa(New PhongKyTucXa With {.So_phong_ktx = so, .Suc_chua = sucChua})
     End Function
 
     ' Paper types are kept by GiayTo_DataAccess; the desk reads them through Load_CacLoai_GiayTo.
@@ -55,8 +59,8 @@ Public Class GoiNhapHocTests
     Public Sub Dal_enrols_admitted_students_in_class_with_papers_and_dormitory()
         Dim dal As New GoiNhapHoc_New_DAL()
         Dim ids = Admit(2031, "A1", "A2", "A3")
-        Dim lop = NewRow("STU_Lop", "Ten_lop", "'K31A'", "ID_lop")
-        Dim phong = NewRow("KTX_PhongKyTucXa", "So_phong_ktx, Suc_chua", "'P31', 4", "ID_phong_ktx")
+        Dim lop = NewClass("K31A")
+        Dim phong = NewRoom("P31", 4)
         Dim gt = PaperTypes("GT31a", "GT31b")
         Dim giayTo As New GiayTo_DataAccess()
         For Each g In gt
@@ -148,8 +152,8 @@ Public Class GoiNhapHocTests
     Public Sub Class_and_dormitory_places_are_kept_once_and_freed_and_a_deleted_student_leaves_them()
         Dim dal As New GoiNhapHoc_New_DAL()
         Dim ids = Admit(2034, "D1", "D2")
-        Dim lop = NewRow("STU_Lop", "Ten_lop", "'K34A'", "ID_lop")
-        Dim phong = NewRow("KTX_PhongKyTucXa", "So_phong_ktx, Suc_chua", "'P34', 2", "ID_phong_ktx")
+        Dim lop = NewClass("K34A")
+        Dim phong = NewRoom("P34", 2)
         For Each i In ids
             Assert.True(dal.Insert_DanhSach(New TELVILIODanhSach With {.ID_sv = CStr(i), .ID_lop = lop}) > 0)
         Next

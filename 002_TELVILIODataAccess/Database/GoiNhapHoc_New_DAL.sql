@@ -230,7 +230,7 @@ AS
 BEGIN
     DELETE FROM STU_HoSoNop WHERE ID_sv = @ID_sv;
     DELETE FROM STU_DanhSach WHERE ID_sv = @ID_sv;
-    DELETE FROM STU_DanhSachSinhVienKTX WHERE ID_sv = @ID_sv;
+    DELETE FROM KTX_DanhSachSinhVien WHERE ID_sv = @ID_sv;
     DELETE FROM STU_HoSoSinhVien WHERE ID_sv = @ID_sv;
     SELECT @@ROWCOUNT;
 END
@@ -352,16 +352,17 @@ BEGIN
     WHERE ID_sv = @ID_sv;
 END
 GO
--- Dormitory placement at the desk: one STU_DanhSachSinhVienKTX row per student, academic year and term.
+-- Dormitory placement at the desk: one row of the residents list KTX_DanhSachSinhVien per student, academic
+-- year and term; a student stays (Dang_o_KTX) from the move-in date until the move-out date.
 CREATE PROCEDURE STU_DanhSachPhongKTX_Load_List
     @Nam_hoc nvarchar(20) = NULL,
     @Id_phong_ktx int
 AS
 BEGIN
     SELECT p.ID_phong_ktx, p.So_phong_ktx, p.Suc_chua,
-        (SELECT COUNT(*) FROM STU_DanhSachSinhVienKTX d
+        (SELECT COUNT(*) FROM KTX_DanhSachSinhVien d
          WHERE d.ID_phong_ktx = p.ID_phong_ktx AND d.Nam_hoc = @Nam_hoc AND d.Dang_o_KTX = 1) AS So_sv_dang_o,
-        p.Suc_chua - (SELECT COUNT(*) FROM STU_DanhSachSinhVienKTX d
+        p.Suc_chua - (SELECT COUNT(*) FROM KTX_DanhSachSinhVien d
          WHERE d.ID_phong_ktx = p.ID_phong_ktx AND d.Nam_hoc = @Nam_hoc AND d.Dang_o_KTX = 1) AS So_cho_trong
     FROM KTX_PhongKyTucXa p
     WHERE @Id_phong_ktx = 0 OR p.ID_phong_ktx = @Id_phong_ktx
@@ -383,7 +384,7 @@ CREATE PROCEDURE STU_DanhSachSinhVienKTX_UPD
     @So_thang_da_o int
 AS
 BEGIN
-    UPDATE STU_DanhSachSinhVienKTX
+    UPDATE KTX_DanhSachSinhVien
     SET ID_phong_ktx = @ID_phong_ktx, Nam_hoc = @Nam_hoc, Ghi_chu = @Ghi_Chu, Hoc_ky = @Ky,
         Ngay_nhap_phong = @Ngay_nhap_phong, Ngay_tra_phong = @Ngay_tra_phong,
         Ghi_chu_nhap_phong = @Ghi_chu_nhap_phong, Ghi_chu_tra_phong = @Ghi_chu_tra_phong,
@@ -408,12 +409,12 @@ CREATE PROCEDURE STU_DanhSachSinhVienKTX_INS
     @So_thang_da_o int
 AS
 BEGIN
-    INSERT INTO STU_DanhSachSinhVienKTX (ID_sv, ID_phong_ktx, Nam_hoc, Hoc_ky, Ghi_chu, Ngay_nhap_phong,
+    INSERT INTO KTX_DanhSachSinhVien (ID_sv, ID_phong_ktx, Nam_hoc, Hoc_ky, Ghi_chu, Ngay_nhap_phong,
         Ngay_tra_phong, Ghi_chu_nhap_phong, Ghi_chu_tra_phong, Dang_o_KTX, So_thang_da_o, Ho_ten, Lop)
     SELECT @ID_sv, @ID_phong_ktx, @Nam_hoc, @Ky, @Ghi_Chu, @Ngay_nhap_phong, @Ngay_tra_phong,
-        @Ghi_chu_nhap_phong, @Ghi_chu_tra_phong, CASE WHEN @Ngay_tra_phong IS NULL THEN 1 ELSE 0 END,
+        @Ghi_chu_nhap_phong, @Ghi_chu_tra_phong, CASE WHEN @Ngay_nhap_phong IS NOT NULL AND @Ngay_tra_phong IS NULL THEN 1 ELSE 0 END,
         @So_thang_da_o, @Ho_ten, @Lop
-    WHERE NOT EXISTS (SELECT 1 FROM STU_DanhSachSinhVienKTX
+    WHERE NOT EXISTS (SELECT 1 FROM KTX_DanhSachSinhVien
         WHERE ID_sv = @ID_sv AND Nam_hoc = @Nam_hoc AND Hoc_ky = @Ky);
     SELECT CASE WHEN @@ROWCOUNT > 0 THEN SCOPE_IDENTITY() ELSE 0 END;
 END
