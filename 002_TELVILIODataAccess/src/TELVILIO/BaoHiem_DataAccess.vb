@@ -56,6 +56,7 @@ Namespace Global.TELVILIO
                     New SqlClient.SqlParameter("@Ma_so_bao_hiem", obj.Ma_so_bao_hiem.ToString),
                     New SqlClient.SqlParameter("@IDPLAN_ThoiGian_SinhVien_CapNhat_ProfileBaoHiem", obj.IDPLAN_ThoiGian_SinhVien_CapNhat_ProfileBaoHiem)}
                 Dim value As Integer = ExecuteSP("STU_Update_BHYT", parameter)
+                Return value
             Catch ex As Exception
 
             End Try
