@@ -307,6 +307,8 @@ CREATE TABLE KTX_BienLaiThuKhacChiTiet (
     ID_bien_lai int,
     ID_thu_chi int,
     So_tien int
+);
+GO
 -- TheSinhVien_DataAccess, BaoHiem_DataAccess, XuLyViPham_DataAccess, KhungDiemRenLuyen_DataAccess, XacMinhVanBang_DataAccess, HocBong, TongHopKhoanThuNhapTruong_DataAccess
 CREATE TABLE STU_TheSinhVien (
     ID_the_sv int IDENTITY(1,1) PRIMARY KEY,
