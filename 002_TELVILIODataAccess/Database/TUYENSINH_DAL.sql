@@ -2,8 +2,8 @@
 -- and STU_HoSoSinhVien (approved). STU_HoSoSinhVienTemp_Insert and STU_ThongTinSinhVien_Report_Load
 -- are the ones its Oracle branches call.
 
--- Highest application code of a year and major: the longest codes first, then the greatest of
--- them, so that TS10 counts above TS9. NULL when the year and major have none yet.
+-- Highest application code of a year and major: the greatest of the longest codes, so that TS10
+-- counts above TS9. NULL when the year and major have none yet.
 CREATE PROCEDURE STU_GETMAX_MAHOSO
     @Nam int,
     @Ma_nganh nvarchar(20) = NULL
@@ -31,6 +31,7 @@ BEGIN
 END
 GO
 
+-- An approved application, into the main table.
 CREATE PROCEDURE STU_XetDuyetHoSo_Insert
     @Ma_ho_so nvarchar(20) = NULL,
     @Ho_ten nvarchar(100) = NULL,
