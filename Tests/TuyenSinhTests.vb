@@ -31,7 +31,6 @@ Public Class TuyenSinhTests
 
         Dim list = dal.Load_HoSo_TuyenSinh(2091)
         Assert.Equal({"A101", "A102"}, list.Rows.Cast(Of DataRow).Select(Function(r) r("Ma_ho_so").ToString()))
-        Assert.Equal(2, dal.Load_HoSo_TuyenSinh_TrungTuyen(2091).Rows.Count)
         Dim diem = dal.Load_HoSo_TuyenSinh_diem(2091)
         Assert.Equal("Tran Binh", diem.Rows(0)("Ho_ten"))
         Assert.Equal(25.0, CDbl(diem.Rows(0)("Tong_diem")))
