@@ -16,14 +16,11 @@ Public Class GoiNhapHocTests
         Me.fx = fx
     End Sub
 
-    ' Admitted students come from the admission code; seeded here, then found through the admitted list.
-    Private Function Admit(nam As Integer, ParamArray codes() As String) As Integer()
-        For Each c In codes
-            fx.Seed("INSERT INTO STU_HoSoSinhVien (Ma_ho_so, Ho_ten, Nam_nhap_hoc, ID_he, Nganh_tuyen_sinh, Dienthoai_canhan) " &
-                    "VALUES ('" & c & "', 'SV " & c & "', " & nam & ", 1, 'CNTT', '090" & c & "')")
-        Next
-        Dim dt As DataTable = New GoiNhapHoc_New_DAL().Load_DanhSach_NhapHoc(nam)
-        Return codes.Select(Function(c) CInt(dt.Select("Ma_ho_so = '" & c & "'")(0)("ID_sv"))).ToArray()
+    ' Admitted students come from the admission code (TUYENSINH_DAL).
+    Private Shared Function Admit(nam As Integer, ParamArray codes() As String) As Integer()
+        Dim ts As New TUYENSINH_DAL()
+        Return codes.Select(Function(c) ts.Insert_HoSo_TuyenSinh(New HoSo With {.Ma_ho_so = c, .Ho_ten = "SV " & c, .Nam_nhap_hoc = nam,
+            .ID_he = 1, .Nganh_tuyen_sinh = "CNTT", .Dienthoai_canhan = "090" & c, .Ngay_dang_ky = New Date(nam, 7, 1)})).ToArray()
     End Function
 
     ' Classes are kept elsewhere (seeded here); rooms by PhongHocKyTucXa_DAL.
@@ -66,8 +63,10 @@ Public Class GoiNhapHocTests
         For Each g In gt
             giayTo.GiayToNamHe_Insert(g, 2031, 1, 0)
         Next
-        ' Notice fee items are kept by KhoanNopGiayBao_DataAccess, whose procedures are not in this branch.
-        fx.Seed("INSERT INTO STU_KhoanNopGiayBao (Ten_khoan_nop, Nam_nhap_hoc, Id_he) VALUES ('Fee31', 2031, 1), ('Fee31', 2031, 2)")
+        Dim khoanNop As New KhoanNopGiayBao_DataAccess()
+        For Each he In {1, 2}
+            khoanNop.Insert_KhoanNopGiayBao(New KhoanNopGiayBao With {.Ten_khoan_nop = "Fee31", .Nam_nhap_hoc = 2031, .Id_he = he})
+        Next
 
         dal.Update_GoiNhapHoc(Enrol(ids(0), 2031, "K31A", False), 0)
         dal.Update_GoiNhapHoc(Enrol(ids(1), 2031, "K31A", True), 0)

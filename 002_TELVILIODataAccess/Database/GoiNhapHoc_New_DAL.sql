@@ -2,9 +2,10 @@
 -- GoiNhapHoc_New_DataAccess calls the same procedures with the same parameters and uses this file too;
 -- STU_HoSoSinhVien_SelectOne is called by GoiNhapHoc_New_DataAccess only.
 -- Admitted students are the rows of STU_HoSoSinhVien of an intake year (Nam_nhap_hoc); the desk marks
--- them registered (Dang_ky_hoc) and enrolled (Da_nhap_truong). A year or ID_sv that a caller sends as
--- text is declared int here: SQL Server converts it. An insert that finds its row already there inserts
--- nothing and answers 0.
+-- them registered (Dang_ky_hoc) and enrolled (Da_nhap_truong). The papers handed in are the rows of
+-- STU_GiayToNop (kept by GiayToNop_DataAccess too), one per student and paper. A year or ID_sv that a
+-- caller sends as text is declared int here: SQL Server converts it. An insert that finds its row
+-- already there inserts nothing and answers 0.
 CREATE PROCEDURE STU_Load_DanhSach_NhapHoc_GNH
     @Nam_nhap_hoc int = NULL
 AS
@@ -93,7 +94,7 @@ AS
 BEGIN
     SELECT h.ID_sv, h.ID_giay_to, g.Ma_giay_to, g.Ten_giay_to, h.Ghi_chu_nop, h.Ghi_chu_tra, h.Da_tra, h.Ngay_tra,
         h.Ban_chinh, h.Ban_sao
-    FROM STU_HoSoNop h
+    FROM STU_GiayToNop h
     JOIN dmGiayTo g ON g.ID_giay_to = h.ID_giay_to
     WHERE h.ID_sv = @ID_sv
     ORDER BY g.Sap_xep, g.ID_giay_to;
@@ -133,9 +134,9 @@ CREATE PROCEDURE STU_Update_GoiNhapHoc_GNH
     @Ngay_sinh datetime = NULL,
     @Tong_diem float,
     @Khoi_thi nvarchar(20) = NULL,
-    @Nganh_tuyen_sinh nvarchar(100) = NULL,
+    @Nganh_tuyen_sinh nvarchar(20) = NULL,
     @UserID_tiep_nhan int,
-    @UserName_tiep_nhan nvarchar(50) = NULL,
+    @UserName_tiep_nhan nvarchar(100) = NULL,
     @Ngay_nhap_hoc datetime = NULL,
     @Lop nvarchar(100) = NULL,
     @Nam_nhap_hoc int,
@@ -159,7 +160,7 @@ CREATE PROCEDURE STU_HoSoNop_CheckExist_GNH
     @ID_giay_to int
 AS
 BEGIN
-    SELECT ID_sv, ID_giay_to FROM STU_HoSoNop WHERE ID_sv = @ID_sv AND ID_giay_to = @ID_giay_to;
+    SELECT ID_sv, ID_giay_to FROM STU_GiayToNop WHERE ID_sv = @ID_sv AND ID_giay_to = @ID_giay_to;
 END
 GO
 CREATE PROCEDURE STU_HoSoNop_Insert_GNH
@@ -173,10 +174,10 @@ CREATE PROCEDURE STU_HoSoNop_Insert_GNH
     @ID_sv int = NULL
 AS
 BEGIN
-    INSERT INTO STU_HoSoNop (ID_sv, ID_giay_to, Ghi_chu_nop, Ghi_chu_tra, Da_tra, Ngay_tra, Ban_chinh, Ban_sao)
+    INSERT INTO STU_GiayToNop (ID_sv, ID_giay_to, Ghi_chu_nop, Ghi_chu_tra, Da_tra, Ngay_tra, Ban_chinh, Ban_sao)
     SELECT @ID_sv, @ID_giay_to, @Ghi_chu_nop, @Ghi_chu_tra, @Da_tra, @Ngay_tra, @Ban_chinh, @Ban_sao
     WHERE @ID_sv IS NOT NULL
-        AND NOT EXISTS (SELECT 1 FROM STU_HoSoNop WHERE ID_sv = @ID_sv AND ID_giay_to = @ID_giay_to);
+        AND NOT EXISTS (SELECT 1 FROM STU_GiayToNop WHERE ID_sv = @ID_sv AND ID_giay_to = @ID_giay_to);
     SELECT CASE WHEN @@ROWCOUNT > 0 THEN SCOPE_IDENTITY() ELSE 0 END;
 END
 GO
@@ -191,7 +192,7 @@ CREATE PROCEDURE STU_HoSoNop_Update_GNH
     @Ban_sao bit
 AS
 BEGIN
-    UPDATE STU_HoSoNop
+    UPDATE STU_GiayToNop
     SET Ghi_chu_nop = @Ghi_chu_nop, Ghi_chu_tra = @Ghi_chu_tra, Da_tra = @Da_tra, Ngay_tra = @Ngay_tra,
         Ban_chinh = @Ban_chinh, Ban_sao = @Ban_sao
     WHERE ID_sv = @ID_sv AND ID_giay_to = @ID_giay_to;
@@ -203,7 +204,7 @@ CREATE PROCEDURE STU_HoSoNop_Delete_GNH
     @ID_giay_to int
 AS
 BEGIN
-    DELETE FROM STU_HoSoNop WHERE ID_sv = @ID_sv AND ID_giay_to = @ID_giay_to;
+    DELETE FROM STU_GiayToNop WHERE ID_sv = @ID_sv AND ID_giay_to = @ID_giay_to;
     SELECT @@ROWCOUNT;
 END
 GO
@@ -211,7 +212,7 @@ CREATE PROCEDURE STU_HoSoNopSV_Delete_GNH
     @ID_sv int
 AS
 BEGIN
-    DELETE FROM STU_HoSoNop WHERE ID_sv = @ID_sv;
+    DELETE FROM STU_GiayToNop WHERE ID_sv = @ID_sv;
     SELECT @@ROWCOUNT;
 END
 GO
@@ -228,7 +229,7 @@ CREATE PROCEDURE STU_HoSoSinhVien_Delete_GNH
     @ID_sv int
 AS
 BEGIN
-    DELETE FROM STU_HoSoNop WHERE ID_sv = @ID_sv;
+    DELETE FROM STU_GiayToNop WHERE ID_sv = @ID_sv;
     DELETE FROM STU_DanhSach WHERE ID_sv = @ID_sv;
     DELETE FROM KTX_DanhSachSinhVien WHERE ID_sv = @ID_sv;
     DELETE FROM STU_HoSoSinhVien WHERE ID_sv = @ID_sv;
@@ -240,7 +241,7 @@ CREATE PROCEDURE STU_Update_NhapHoc_GNH
     @Dang_ky_hoc bit,
     @Da_nhap_truong bit,
     @UserID_tiep_nhan int,
-    @UserName_tiep_nhan nvarchar(50) = NULL,
+    @UserName_tiep_nhan nvarchar(100) = NULL,
     @Lop nvarchar(100) = NULL
 AS
 BEGIN
@@ -287,7 +288,7 @@ BEGIN
     SELECT s.ID_sv, s.Ma_sv, s.Ho_ten, s.Ngay_sinh, s.Lop, s.Ngay_nhap_hoc, s.UserName_tiep_nhan,
         g.ID_giay_to, g.Ma_giay_to, g.Ten_giay_to, h.Ban_chinh, h.Ban_sao, h.Ghi_chu_nop, h.Da_tra, h.Ngay_tra
     FROM STU_HoSoSinhVien s
-    JOIN STU_HoSoNop h ON h.ID_sv = s.ID_sv
+    JOIN STU_GiayToNop h ON h.ID_sv = s.ID_sv
     JOIN dmGiayTo g ON g.ID_giay_to = h.ID_giay_to
     WHERE s.ID_sv = @ID_sv
     ORDER BY g.Sap_xep, g.ID_giay_to;
@@ -310,10 +311,10 @@ CREATE PROCEDURE STU_Load_KhoanNop_InGiayBaoTrungTuyen
     @Id_he int
 AS
 BEGIN
-    SELECT Id_khoan_nop, Ten_khoan_nop, Noi_dung
+    SELECT ID_khoan_nop, Ten_khoan_nop, Noi_dung
     FROM STU_KhoanNopGiayBao
-    WHERE Nam_nhap_hoc = @Nam_nhap_hoc AND Id_he = @Id_he
-    ORDER BY Id_khoan_nop;
+    WHERE Nam_nhap_hoc = @Nam_nhap_hoc AND ID_he = @Id_he
+    ORDER BY ID_khoan_nop;
 END
 GO
 CREATE PROCEDURE STU_TK_SinhVienDangKy_TheoNganh
