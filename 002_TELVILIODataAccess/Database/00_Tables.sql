@@ -90,7 +90,8 @@ CREATE TABLE STU_HoSoSinhVien (
     ID_dan_toc int,
     ID_quoc_tich int,
     Hinh_thuc_nop_tien nvarchar(50),
-    So_tien int
+    So_tien int,
+    ID_chuyen_nganh int
 );
 GO
 CREATE TABLE STU_Lop (
@@ -614,5 +615,79 @@ CREATE TABLE STU_GiayToNop (
     Da_tra bit,
     Ngay_tra datetime,
     Ghi_chu_tra nvarchar(500)
+);
+GO
+
+-- DanhSachThiSinh_DataAccess (and the columns Ma_ho_so, ID_he, ID_chuyen_nganh of STU_HoSoSinhVien above)
+CREATE TABLE TS_ChuyenNganh (
+    ID_chuyen_nganh int IDENTITY(1,1) PRIMARY KEY,
+    Ten_chuyen_nganh nvarchar(200)
+);
+GO
+CREATE TABLE TS_DanhSachThiSinh (
+    ID_thi_sinh int IDENTITY(1,1) PRIMARY KEY,
+    Ma_ho_so nvarchar(20),
+    Ho_ten nvarchar(100),
+    Ngay_sinh datetime,
+    Nam_tuyen_sinh int,
+    ID_he int,
+    Dot_thi int,
+    ID_dot_tuyen int,
+    ID_chuyen_nganh int,
+    Trung_tuyen bit,
+    ID_sv int
+);
+GO
+CREATE TABLE TS_ThiSinh_MonBSKT (
+    ID_thi_sinh_mon int IDENTITY(1,1) PRIMARY KEY,
+    ID_thi_sinh int,
+    ID_mon int
+);
+GO
+CREATE TABLE TS_ToChucThi (
+    ID_thi_TS int IDENTITY(1,1) PRIMARY KEY,
+    Nam_tuyen_sinh int,
+    ID_he int,
+    Dot_thi int,
+    ID_mon int,
+    Ngay_thi datetime,
+    Thoi_gian_lam_bai int,
+    ID_hinh_thuc_thi int,
+    Locked bit,
+    Thoi_gian_thi_mon nvarchar(100),
+    Thoi_gian_lam_thu_tuc nvarchar(100)
+);
+GO
+CREATE TABLE TS_ToChucThi_PhongThi (
+    ID_phong_thi int IDENTITY(1,1) PRIMARY KEY,
+    Ten_phong_thi nvarchar(100),
+    ID_phong int,
+    So_thi_sinh int,
+    So_giam_thi int
+);
+GO
+CREATE TABLE TS_ToChucThiChiTiet (
+    ID_thi_TS_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    Nam_tuyen_sinh int,
+    ID_he int,
+    Dot_thi int,
+    ID_thi_sinh int,
+    So_bao_danh nvarchar(20),
+    Ghi_chu_thi nvarchar(500),
+    ID_phong_thi int
+);
+GO
+CREATE TABLE TS_ToChucThiChiTiet_GanPhong (
+    ID_thi_TS_Gan_Phong int IDENTITY(1,1) PRIMARY KEY,
+    ID_thi_TS int,
+    ID_thi_TS_chi_tiet int,
+    Mien_thi bit,
+    Ghi_chu_phong_thi nvarchar(500),
+    Tui_so int,
+    So_phach nvarchar(20),
+    Diem_thi float,
+    Diem_thi1 float,
+    Diem_thi2 float,
+    Ghi_chu_thi nvarchar(500)
 );
 GO
