@@ -92,7 +92,7 @@ Public Class ChotTienPhong_DataAccess
                 args(3) = New SqlClient.SqlParameter("@Lock", isLock)
 
 
-                TELVILIOConnect.Connect.SelectTableSP("STU_KTX_TienPhong_Unlock_Lock", args)
+                Return TELVILIOConnect.Connect.ExecuteSP("STU_KTX_TienPhong_Unlock_Lock", args)
             Else
                 ' The flag is sent as the text True or False with capital letters. The
                 ' utility-charge version sends lowercase.
