@@ -31,17 +31,172 @@ CREATE TABLE GiayToNamHe (
     ID_doi_tuong_ts int NOT NULL
 );
 GO
-
--- DanhSachDangKyVeSinh_DataAccess, ThietBiPhong_YeuCauSua_DataAccess, DanhMucThietBiPhong_DataAccess, ChotTienDienNuoc_DataAccess, ChotTienPhong_DataAccess
--- Students, dormitory rooms, residents per term, room prices per month and meter readings: the
--- same definitions as the block of PhongHocKyTucXa_DAL, GiaPhong_DTO and BienLaiThuKhac_DataAccess.
+-- DanhSachHoiThaoCapTruong_DataAccess.vb, DanhSachHoiThaoCapKhoa_DataAccess.vb, BaoVeDeCuong_HoiDong_DataAccess.vb, BaoVeDeCuong_DanhGia_DataAccess.vb
 CREATE TABLE STU_HoSoSinhVien (
     ID_sv int IDENTITY(1,1) PRIMARY KEY,
     Ma_sv nvarchar(20),
     Ho_ten nvarchar(100),
-    ID_lop int
+    ID_lop int,
+    Nam_nhap_hoc int
 );
 GO
+CREATE TABLE STU_Lop (
+    ID_lop int IDENTITY(1,1) PRIMARY KEY,
+    Ten_lop nvarchar(100),
+    ID_he int,
+    ID_khoa int,
+    Khoa_hoc int,
+    ID_chuyen_nganh int
+);
+GO
+CREATE TABLE PLAN_CanBo (
+    ID_cb int IDENTITY(1,1) PRIMARY KEY,
+    Ma_cb nvarchar(20),
+    Ho_ten nvarchar(100)
+);
+GO
+CREATE TABLE SDH_DeTai (
+    ID_de_tai int IDENTITY(1,1) PRIMARY KEY,
+    Ten_de_tai nvarchar(500),
+    ID_sv int
+);
+GO
+CREATE TABLE SDH_DanhSachHoiThaoCapTruong (
+    ID_hoi_thao int IDENTITY(1,1) PRIMARY KEY,
+    ID_de_tai int,
+    Lan int,
+    Thoi_gian datetime,
+    Ten_hoi_thao nvarchar(500),
+    Danh_gia int
+);
+GO
+CREATE TABLE SDH_DanhSachHoiThaoCapTruongChiTiet (
+    ID_hoi_thao_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    ID_hoi_thao int,
+    ID_chuc_danh int,
+    IsVang_mat bit,
+    Ma_cb nvarchar(20)
+);
+GO
+CREATE TABLE SDH_DanhSachHoiThaoCapKhoa (
+    ID_hoi_thao int IDENTITY(1,1) PRIMARY KEY,
+    ID_de_tai int,
+    Lan int,
+    Thoi_gian datetime,
+    Ten_hoi_thao nvarchar(500),
+    Danh_gia int,
+    Noi_dung nvarchar(max)
+);
+GO
+CREATE TABLE SDH_DanhSachHoiThaoCapKhoaChiTiet (
+    ID_hoi_thao_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    ID_hoi_thao int,
+    ID_chuc_danh int,
+    IsVang_mat bit,
+    Ma_cb nvarchar(20)
+);
+GO
+CREATE TABLE NCS_LuanAnDangKyYTuong (
+    ID_luan_an_y_tuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Ten_luan_an_VN nvarchar(500)
+);
+GO
+CREATE TABLE NCS_BaoVeDeCuong_HoiDong (
+    ID_y_tuong_hoi_dong_de_cuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_luan_an_y_tuong int,
+    Lan_bao_ve int,
+    So_quyet_dinh nvarchar(50),
+    Ngay_quyet_dinh datetime,
+    File_dinh_kem nvarchar(500),
+    Ma_cb1 nvarchar(20),
+    Ho_ten_cb1 nvarchar(100),
+    Don_vi_cb1 nvarchar(200),
+    SDT_cb1 nvarchar(20),
+    Email_cb1 nvarchar(100),
+    ID_chuc_danh_cb1 int,
+    Ngan_hang_cb1 nvarchar(100),
+    So_tai_khoan_cb1 nvarchar(50),
+    Ma_so_thue_cb1 nvarchar(50),
+    Ma_cb2 nvarchar(20),
+    Ho_ten_cb2 nvarchar(100),
+    Don_vi_cb2 nvarchar(200),
+    SDT_cb2 nvarchar(20),
+    Email_cb2 nvarchar(100),
+    ID_chuc_danh_cb2 int,
+    Ngan_hang_cb2 nvarchar(100),
+    So_tai_khoan_cb2 nvarchar(50),
+    Ma_so_thue_cb2 nvarchar(50),
+    Ma_cb3 nvarchar(20),
+    Ho_ten_cb3 nvarchar(100),
+    Don_vi_cb3 nvarchar(200),
+    SDT_cb3 nvarchar(20),
+    Email_cb3 nvarchar(100),
+    ID_chuc_danh_cb3 int,
+    Ngan_hang_cb3 nvarchar(100),
+    So_tai_khoan_cb3 nvarchar(50),
+    Ma_so_thue_cb3 nvarchar(50),
+    Ma_cb4 nvarchar(20),
+    Ho_ten_cb4 nvarchar(100),
+    Don_vi_cb4 nvarchar(200),
+    SDT_cb4 nvarchar(20),
+    Email_cb4 nvarchar(100),
+    ID_chuc_danh_cb4 int,
+    Ngan_hang_cb4 nvarchar(100),
+    So_tai_khoan_cb4 nvarchar(50),
+    Ma_so_thue_cb4 nvarchar(50),
+    Ma_cb5 nvarchar(20),
+    Ho_ten_cb5 nvarchar(100),
+    Don_vi_cb5 nvarchar(200),
+    SDT_cb5 nvarchar(20),
+    Email_cb5 nvarchar(100),
+    ID_chuc_danh_cb5 int,
+    Ngan_hang_cb5 nvarchar(100),
+    So_tai_khoan_cb5 nvarchar(50),
+    Ma_so_thue_cb5 nvarchar(50)
+);
+GO
+CREATE TABLE NCS_BaoVeDeCuong_HoiDongKin (
+    ID_y_tuong_hoi_dong_de_cuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_luan_an_y_tuong int,
+    Lan_bao_ve int,
+    So_quyet_dinh nvarchar(50),
+    Ngay_quyet_dinh datetime,
+    File_dinh_kem nvarchar(500),
+    Ma_cb1 nvarchar(20),
+    ID_chuc_danh_cb1 int,
+    Ma_cb2 nvarchar(20),
+    ID_chuc_danh_cb2 int,
+    Ma_cb3 nvarchar(20),
+    ID_chuc_danh_cb3 int,
+    Ma_cb4 nvarchar(20),
+    ID_chuc_danh_cb4 int,
+    Ma_cb5 nvarchar(20),
+    ID_chuc_danh_cb5 int
+);
+GO
+CREATE TABLE NCS_BaoVeDeCuong_DanhGia (
+    ID_hoi_dong_danh_gia_de_cuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_y_tuong_hoi_dong_de_cuong int,
+    Danh_gia_cb1 bit,
+    Danh_gia_cb2 bit,
+    Danh_gia_cb3 bit,
+    Danh_gia_cb4 bit,
+    Danh_gia_cb5 bit,
+    Ket_luan_hoi_dong bit,
+    Y_kien_hoi_dong nvarchar(max)
+);
+GO
+CREATE TABLE NCS_BaoVeDeCuong_DanhGia_HoiDongKin (
+    ID_hoi_dong_danh_gia_de_cuong int IDENTITY(1,1) PRIMARY KEY,
+    ID_y_tuong_hoi_dong_de_cuong int,
+    Danh_gia_cb1 bit,
+    Ket_luan_hoi_dong bit,
+    Y_kien_hoi_dong nvarchar(max)
+);
+GO
+
+-- PhongHocKyTucXa_DAL, GiaPhong_DTO (DanhSachSinhVien_KTX_DataAccess, GiaPhong_DAL), BienLaiThuKhac_DataAccess
 CREATE TABLE KTX_PhongKyTucXa (
     ID_phong_ktx int IDENTITY(1,1) PRIMARY KEY,
     So_phong_ktx nvarchar(20),
@@ -51,6 +206,18 @@ CREATE TABLE KTX_PhongKyTucXa (
     Suc_chua int,
     Thiet_bi nvarchar(500),
     ID_gioi_tinh int
+);
+GO
+CREATE TABLE KTX_NguoiDung_NhaKTX (
+    ID_nguoi_dung_nha int IDENTITY(1,1) PRIMARY KEY,
+    UserID int,
+    ID_nha_ktx int
+);
+GO
+CREATE TABLE KTX_XetDuyetSinhVien (
+    ID_xet_duyet int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Ngay_xet_duyet datetime
 );
 GO
 CREATE TABLE KTX_DanhSachSinhVien (
@@ -88,12 +255,178 @@ CREATE TABLE KTX_SoDienNuoc (
     Chi_so_nuoc int
 );
 GO
-CREATE TABLE PLAN_CanBo (
-    ID_cb int IDENTITY(1,1) PRIMARY KEY,
-    Ma_cb nvarchar(20),
-    Ho_ten nvarchar(100)
+CREATE TABLE PLAN_PhongHoc (
+    ID_phong int IDENTITY(1,1) PRIMARY KEY,
+    ID_co_so int,
+    ID_nha int,
+    ID_tang int,
+    So_phong nvarchar(20)
 );
 GO
+CREATE TABLE KTX_BienLaiThuKhac (
+    ID_bien_lai int IDENTITY(1,1) PRIMARY KEY,
+    Hoc_ky int,
+    Nam_hoc nvarchar(20),
+    Dot_thu int,
+    Lan_thu int,
+    ID_sv int,
+    Thu_chi bit,
+    So_phieu nvarchar(50),
+    Ngay_thu datetime,
+    Noi_dung nvarchar(500),
+    So_tien int,
+    So_tien_chu nvarchar(500),
+    Ngoai_te nvarchar(20),
+    Huy_phieu bit,
+    Ghi_chu nvarchar(500),
+    Nguoi_thu nvarchar(100),
+    Printed bit,
+    Gian_thu bit,
+    so_phieu_header nvarchar(20),
+    ID_loai int,
+    Ma_don_hang int,
+    So_phieu_main int,
+    Hoc_lai int,
+    Signature nvarchar(max),
+    Hinh_thuc_thu int,
+    Nguoi_huy nvarchar(100),
+    Nguoi_sua_phieu nvarchar(100),
+    Chi_tu_hoa_don bit,
+    Hoa_don_chi nvarchar(100),
+    ID_thi_sinh int,
+    Nam_tuyen_sinh int,
+    Nhap_hoc bit,
+    Loai_thu int,
+    Trang_thai_xuat_HD bit,
+    ID_co_so int,
+    So_phieu_Group int
+);
+GO
+CREATE TABLE KTX_BienLaiThuKhacChiTiet (
+    ID_bien_lai_sub int IDENTITY(1,1) PRIMARY KEY,
+    ID_bien_lai int,
+    ID_thu_chi int,
+    So_tien int
+-- TheSinhVien_DataAccess, BaoHiem_DataAccess, XuLyViPham_DataAccess, KhungDiemRenLuyen_DataAccess, XacMinhVanBang_DataAccess, HocBong, TongHopKhoanThuNhapTruong_DataAccess
+CREATE TABLE STU_TheSinhVien (
+    ID_the_sv int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Ngay_cap_the_sv datetime,
+    Xin_cap_lai_the_sv bit,
+    Ngay_xin_cap_lai_the_sv datetime
+);
+GO
+CREATE TABLE STU_BaoHiem (
+    ID_bao_hiem int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Nam_hoc nvarchar(20),
+    Dot nvarchar(20),
+    Ma_so_bao_hiem nvarchar(50),
+    Ngay_cap_bao_hiem datetime,
+    Ngay_het_han_bao_hiem datetime,
+    Ly_do nvarchar(500),
+    IDPLAN_ThoiGian_SinhVien_CapNhat_ProfileBaoHiem int,
+    Noi_dang_ky_kham_benh int,
+    Mua_tai_truong bit,
+    Dac_biet bit,
+    CoMa_BHYT_MuangoaiID int
+);
+GO
+CREATE TABLE STU_KhungDiemRenLuyen (
+    ID_khung_rl int IDENTITY(1,1) PRIMARY KEY,
+    Noi_dung_rl nvarchar(500),
+    ID_loai_rl int,
+    Muc_diem1 float,
+    Muc_diem2 float,
+    Ghi_chu nvarchar(500),
+    Giam_diem bit
+);
+GO
+CREATE TABLE STU_XuLyViPham (
+    ID_xu_ly int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    ID_khung_rl int,
+    Hinh_thuc_xl nvarchar(200),
+    Nguoi_phat_hien nvarchar(100),
+    Ngay_phat_hien datetime,
+    Dia_diem nvarchar(200),
+    Hoc_ky int,
+    Nam_hoc nvarchar(20),
+    Diem float,
+    Mo_ta nvarchar(max)
+);
+GO
+CREATE TABLE STU_XacMinhVanBang (
+    ID_van_bang int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Noi_cap nvarchar(200),
+    So_hieu nvarchar(50),
+    So_vao_so nvarchar(50),
+    isDa_xac_minh bit,
+    File_dinh_kem nvarchar(500),
+    Ghi_chu nvarchar(500),
+    He_dt_vb nvarchar(100)
+);
+GO
+CREATE TABLE MARK_MonHoc (
+    ID_mon int IDENTITY(1,1) PRIMARY KEY,
+    Ky_hieu nvarchar(20),
+    Ten_mon nvarchar(200),
+    So_tin_chi float
+);
+GO
+CREATE TABLE MARK_Diem (
+    ID_diem int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    ID_mon int,
+    Hoc_ky int,
+    Nam_hoc nvarchar(20),
+    Diem float
+);
+GO
+CREATE TABLE STU_HocBong_DinhMuc (
+    ID_dinh_muc int IDENTITY(1,1) PRIMARY KEY,
+    PhanLoai int,
+    ID int,
+    ID_xl_hb int,
+    So_tien money
+);
+GO
+CREATE TABLE STU_DM_TienThuong_Khoa (
+    ID_tien_thuong int IDENTITY(1,1) PRIMARY KEY,
+    PhanLoai int,
+    ID int,
+    Nam_hoc nvarchar(20),
+    Hoc_ky int,
+    ID_khoa int,
+    So_tien money
+);
+GO
+CREATE TABLE ACC_ThuChi (
+    ID_thu_chi int IDENTITY(1,1) PRIMARY KEY,
+    Ten_thu_chi nvarchar(200)
+);
+GO
+CREATE TABLE ACC_BienLaiThu (
+    ID_bien_lai int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Hoc_ky int,
+    Nam_hoc nvarchar(20),
+    So_phieu nvarchar(20),
+    Ngay_thu datetime,
+    Nhap_hoc bit
+);
+GO
+CREATE TABLE ACC_BienLaiThuChiTiet (
+    ID_bien_lai_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    ID_bien_lai int,
+    ID_thu_chi int,
+    So_tien money
+);
+GO
+
+-- DanhSachDangKyVeSinh_DataAccess, ThietBiPhong_YeuCauSua_DataAccess, DanhMucThietBiPhong_DataAccess, ChotTienDienNuoc_DataAccess, ChotTienPhong_DataAccess
+-- (students, staff, dormitory rooms, residents per term, room prices and meter readings: the tables above)
 -- Cleaning rounds and the students signed up for each (isHoan_thanh: the cleaning is done).
 CREATE TABLE KTX_DotVeSinh (
     ID_dot_ve_sinh int IDENTITY(1,1) PRIMARY KEY,
