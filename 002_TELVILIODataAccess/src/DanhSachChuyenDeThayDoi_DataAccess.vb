@@ -11,6 +11,19 @@ Public Class DanhSachChuyenDeThayDoi_DataAccess
     Public Function DanhSachChuyenDeThayDoi_Insert(obj As TELVILIODanhSachDeTaiThayDoi) As Integer
         Try
             Dim obSelect As Integer
+            Dim pList(10) As SqlParameter
+            pList(0) = New SqlParameter("@ID_thay_doi", obj.ID_thay_doi)
+            pList(1) = New SqlParameter("@ID_de_tai", obj.ID_de_tai)
+            pList(2) = New SqlParameter("@Loai_thay_doi", obj.Loai_thay_doi)
+            pList(3) = New SqlParameter("@So_qd", obj.So_qd)
+            pList(4) = New SqlParameter("@Ngay_qd", obj.Ngay_qd)
+            pList(5) = New SqlParameter("@Ten_de_tai_cu", obj.Ten_de_tai_cu)
+            pList(6) = New SqlParameter("@Ten_de_tai_moi", obj.Ten_de_tai_moi)
+            pList(7) = New SqlParameter("@Don_vi_sinh_hoat_cu", obj.Don_vi_sinh_hoat_cu)
+            pList(8) = New SqlParameter("@Don_vi_sinh_hoat_moi", obj.Don_vi_sinh_hoat_moi)
+            pList(9) = New SqlParameter("@Ma_cb_cu", obj.Ma_cb_cu)
+            pList(10) = New SqlParameter("@Ma_cb_moi", obj.Ma_cb_moi)
+            obSelect = ExecuteSP("SDH_DanhSachChuyenDeThayDoi_Insert", pList)
             Return obSelect
 
         Catch ex As Exception
