@@ -15,15 +15,16 @@ Public Class DanhSachHoiDongPhanBienTests
             .ID_de_tai = idDeTai, .Ngay_bao_ve = #2033-05-02#, .Dia_diem = "P1", .File_dinh_kem = "qd.pdf"}
     End Function
 
-    Private Function NewTopic(idSv As Integer) As Integer
+    Private Function NewTopic(sv As String) As Integer
+        Dim idSv = TELVILIOConnect.Connect.SelectTable("SELECT ID_sv FROM STU_HoSoSinhVien WHERE Ma_sv = '" & sv & "'").Rows(0)(0)
         Return New DeTai_DataAccess().Insert_DeTai(New TELVILIODeTai With {.ID_sv = New TELVILIODanhSachSinhVien With {.ID_sv = CStr(idSv)},
-            .ID_cb_1 = New TELVILIOCanBo, .ID_cb_2 = New TELVILIOCanBo, .Ten_de_tai = "T" & idSv, .Nam = 2033, .Dot = 1})
+            .ID_cb_1 = New TELVILIOCanBo, .ID_cb_2 = New TELVILIOCanBo, .Ten_de_tai = "T" & sv, .Nam = 2033, .Dot = 1})
     End Function
 
     <Fact>
     Public Sub Keeps_review_councils_and_lists_them_by_round_and_class()
-        fx.Seed("INSERT INTO STU_HoSoSinhVien (ID_sv, Ma_sv, Ho_ten, ID_lop) VALUES (401, 'SV401', 'Khoa', 71), (402, 'SV402', 'Lan', 72);")
-        Dim t1 = NewTopic(401), t2 = NewTopic(402)
+        fx.Seed("INSERT INTO STU_HoSoSinhVien (Ma_sv, Ho_ten, ID_lop) VALUES ('SV401', 'Khoa', 71), ('SV402', 'Lan', 72);")
+        Dim t1 = NewTopic("SV401"), t2 = NewTopic("SV402")
         Dim h1 = da.DanhSachHoiDongPhanBien_Insert(Council(t1, 1, "PB1"))
         Dim h2 = da.DanhSachHoiDongPhanBien_Insert(Council(t2, 1, "PB2"))
         Dim h3 = da.DanhSachHoiDongPhanBien_Insert(Council(t1, 2, "PB3"))

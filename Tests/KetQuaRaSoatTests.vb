@@ -12,12 +12,13 @@ Public Class KetQuaRaSoatTests
 
     <Fact>
     Public Sub Records_screening_results_and_lists_them_by_class()
-        fx.Seed("INSERT INTO STU_HoSoSinhVien (ID_sv, Ma_sv, Ho_ten, ID_lop) VALUES (801, 'SV801', 'Quang', 81), (802, 'SV802', 'Son', 82);
+        fx.Seed("INSERT INTO STU_HoSoSinhVien (Ma_sv, Ho_ten, ID_lop) VALUES ('SV801', 'Quang', 81), ('SV802', 'Son', 82);
                  INSERT INTO PLAN_CanBo (Ma_cb, Ho_ten) VALUES ('CB801', 'Tam');")
         Dim topics As New DeTai_DataAccess()
         Dim ids As New List(Of Integer)
-        For Each sv In {801, 801, 802}
-            Dim t = topics.Insert_DeTai(New TELVILIODeTai With {.ID_sv = New TELVILIODanhSachSinhVien With {.ID_sv = CStr(sv)},
+        For Each sv In {"SV801", "SV801", "SV802"}
+            Dim idSv = TELVILIOConnect.Connect.SelectTable("SELECT ID_sv FROM STU_HoSoSinhVien WHERE Ma_sv = '" & sv & "'").Rows(0)(0)
+            Dim t = topics.Insert_DeTai(New TELVILIODeTai With {.ID_sv = New TELVILIODanhSachSinhVien With {.ID_sv = CStr(idSv)},
                 .ID_cb_1 = New TELVILIOCanBo, .ID_cb_2 = New TELVILIOCanBo, .Ten_de_tai = "T" & sv, .Nam = 2036, .Dot = 1})
             ids.Add(da.KetQuaRaSoat_Insert(New TELVILIOKetQuaRaSoat With {.ID_de_tai = t, .Lan = ids.Count + 1, .Ngay_nhan = #2036-03-01#,
                 .Ngay_thong_bao_ket_qua = #2036-03-10#, .Ma_cb = "CB801", .Ty_le_trung_lap = 12.5, .File_dinh_kem = "f.pdf", .Ket_luan = "Dat"}))

@@ -31,8 +31,6 @@ CREATE TABLE GiayToNamHe (
     ID_doi_tuong_ts int NOT NULL
 );
 GO
-
--- DeTai_DataAccess, DanhSachHoiDongPhanBien_DataAccess, HoiDongThayDoiTenDeTai_DataAccess, DanhSachChuyenDeThayDoi_DataAccess, KetQuaRaSoat_DataAccess
 -- DanhSachHoiThaoCapTruong_DataAccess.vb, DanhSachHoiThaoCapKhoa_DataAccess.vb, BaoVeDeCuong_HoiDong_DataAccess.vb, BaoVeDeCuong_DanhGia_DataAccess.vb
 CREATE TABLE STU_HoSoSinhVien (
     ID_sv int IDENTITY(1,1) PRIMARY KEY,
@@ -64,86 +62,6 @@ CREATE TABLE SDH_DeTai (
     Da_hoan_thanh bit,
     Muc_tieu_de_tai nvarchar(max),
     Noi_dung nvarchar(max)
-);
-GO
-CREATE TABLE SDH_DanhSachHoiDong (
-    ID_hd int IDENTITY(1,1) PRIMARY KEY,
-    So_qd nvarchar(50),
-    Ngay_lap datetime,
-    Ten_hd nvarchar(200),
-    Nam_hd int,
-    Dot_bao_ve_hd int,
-    ID_tb int
-);
-GO
-CREATE TABLE SDH_DanhSachHoiDongChiTiet (
-    ID_hd_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
-    ID_hd int,
-    ID_cb int,
-    ID_chuc_danh_hd int
-);
-GO
-CREATE TABLE SDH_DanhSachHoiDongPhanBien (
-    ID_hoi_dong int IDENTITY(1,1) PRIMARY KEY,
-    So_qd nvarchar(50),
-    Ngay_qd datetime,
-    Lan int,
-    ID_de_tai int,
-    Ngay_bao_ve datetime,
-    Dia_diem nvarchar(200),
-    File_dinh_kem nvarchar(500)
-);
-GO
-CREATE TABLE SDH_DanhSachHoiDongPhanBienChiTiet (
-    ID_hoi_dong_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
-    ID_hoi_dong int,
-    Ma_cb nvarchar(20),
-    ID_chuc_danh int,
-    Danh_gia int
-);
-GO
-CREATE TABLE SDH_HoiDongThayDoiTenDeTai (
-    ID_hoi_dong int IDENTITY(1,1) PRIMARY KEY,
-    So_qd nvarchar(50),
-    Ngay_qd datetime,
-    Ten_de_tai nvarchar(500),
-    Noi_dung nvarchar(max),
-    ID_de_tai int
-);
-GO
-CREATE TABLE SDH_HoiDongThayDoiTenDeTaiChiTiet (
-    ID_hoi_dong_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
-    ID_hoi_dong int,
-    Ma_cb nvarchar(20),
-    ID_chuc_danh int
-);
-GO
-CREATE TABLE SDH_DanhSachChuyenDeThayDoi (
-    ID_chuyen_de_thay_doi int IDENTITY(1,1) PRIMARY KEY,
-    ID_thay_doi int,
-    ID_de_tai int,
-    Loai_thay_doi int,
-    So_qd nvarchar(50),
-    Ngay_qd datetime,
-    Ten_de_tai_cu nvarchar(500),
-    Ten_de_tai_moi nvarchar(500),
-    Don_vi_sinh_hoat_cu nvarchar(200),
-    Don_vi_sinh_hoat_moi nvarchar(200),
-    Ma_cb_cu nvarchar(20),
-    Ma_cb_moi nvarchar(20)
-);
-GO
-CREATE TABLE SDH_KetQuaRaSoat (
-    ID int IDENTITY(1,1) PRIMARY KEY,
-    ID_de_tai int,
-    Lan int,
-    Ngay_nhan datetime,
-    Ngay_thong_bao_ket_qua datetime,
-    Ma_cb nvarchar(20),
-    Ty_le_trung_lap float,
-    File_dinh_kem nvarchar(500),
-    Ket_luan nvarchar(max)
-    ID_sv int
 );
 GO
 CREATE TABLE SDH_DanhSachHoiThaoCapTruong (
@@ -278,5 +196,86 @@ CREATE TABLE NCS_BaoVeDeCuong_DanhGia_HoiDongKin (
     Danh_gia_cb1 bit,
     Ket_luan_hoi_dong bit,
     Y_kien_hoi_dong nvarchar(max)
+);
+GO
+
+-- DeTai_DataAccess, DanhSachHoiDongPhanBien_DataAccess, HoiDongThayDoiTenDeTai_DataAccess, DanhSachChuyenDeThayDoi_DataAccess, KetQuaRaSoat_DataAccess
+CREATE TABLE SDH_DanhSachHoiDong (
+    ID_hd int IDENTITY(1,1) PRIMARY KEY,
+    So_qd nvarchar(50),
+    Ngay_lap datetime,
+    Ten_hd nvarchar(200),
+    Nam_hd int,
+    Dot_bao_ve_hd int,
+    ID_tb int
+);
+GO
+CREATE TABLE SDH_DanhSachHoiDongChiTiet (
+    ID_hd_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    ID_hd int,
+    ID_cb int,
+    ID_chuc_danh_hd int
+);
+GO
+CREATE TABLE SDH_DanhSachHoiDongPhanBien (
+    ID_hoi_dong int IDENTITY(1,1) PRIMARY KEY,
+    So_qd nvarchar(50),
+    Ngay_qd datetime,
+    Lan int,
+    ID_de_tai int,
+    Ngay_bao_ve datetime,
+    Dia_diem nvarchar(200),
+    File_dinh_kem nvarchar(500)
+);
+GO
+CREATE TABLE SDH_DanhSachHoiDongPhanBienChiTiet (
+    ID_hoi_dong_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    ID_hoi_dong int,
+    Ma_cb nvarchar(20),
+    ID_chuc_danh int,
+    Danh_gia int
+);
+GO
+CREATE TABLE SDH_HoiDongThayDoiTenDeTai (
+    ID_hoi_dong int IDENTITY(1,1) PRIMARY KEY,
+    So_qd nvarchar(50),
+    Ngay_qd datetime,
+    Ten_de_tai nvarchar(500),
+    Noi_dung nvarchar(max),
+    ID_de_tai int
+);
+GO
+CREATE TABLE SDH_HoiDongThayDoiTenDeTaiChiTiet (
+    ID_hoi_dong_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    ID_hoi_dong int,
+    Ma_cb nvarchar(20),
+    ID_chuc_danh int
+);
+GO
+CREATE TABLE SDH_DanhSachChuyenDeThayDoi (
+    ID_chuyen_de_thay_doi int IDENTITY(1,1) PRIMARY KEY,
+    ID_thay_doi int,
+    ID_de_tai int,
+    Loai_thay_doi int,
+    So_qd nvarchar(50),
+    Ngay_qd datetime,
+    Ten_de_tai_cu nvarchar(500),
+    Ten_de_tai_moi nvarchar(500),
+    Don_vi_sinh_hoat_cu nvarchar(200),
+    Don_vi_sinh_hoat_moi nvarchar(200),
+    Ma_cb_cu nvarchar(20),
+    Ma_cb_moi nvarchar(20)
+);
+GO
+CREATE TABLE SDH_KetQuaRaSoat (
+    ID int IDENTITY(1,1) PRIMARY KEY,
+    ID_de_tai int,
+    Lan int,
+    Ngay_nhan datetime,
+    Ngay_thong_bao_ket_qua datetime,
+    Ma_cb nvarchar(20),
+    Ty_le_trung_lap float,
+    File_dinh_kem nvarchar(500),
+    Ket_luan nvarchar(max)
 );
 GO
