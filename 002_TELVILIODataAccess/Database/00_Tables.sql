@@ -36,12 +36,70 @@ CREATE TABLE STU_HoSoSinhVien (
     ID_sv int IDENTITY(1,1) PRIMARY KEY,
     Ma_sv nvarchar(20),
     Ho_ten nvarchar(100),
-    ID_lop int
+    ID_lop int,
+    Nam_nhap_hoc int,
+    Ma_ho_so nvarchar(20),
+    ID_gioi_tinh int,
+    Ngay_sinh datetime,
+    Nam_sinh int,
+    ID_tinh_ns int,
+    ID_tinh_tt int,
+    ID_huyen_tt int,
+    Xa_phuong_tt nvarchar(100),
+    Thon_xom nvarchar(100),
+    So_nha nvarchar(100),
+    Dia_chi_tt nvarchar(200),
+    CMND nvarchar(50),
+    Noi_cap nvarchar(100),
+    Ngay_cap datetime,
+    Dienthoai_canhan nvarchar(50),
+    Email nvarchar(100),
+    ID_khu_vuc_TS int,
+    ID_doi_tuong_TS int,
+    Trinh_do_TN nvarchar(50),
+    Ho_ten_cha nvarchar(100),
+    Dia_chi_bao_tin nvarchar(200),
+    Dienthoai_canhan_cha nvarchar(50),
+    Dien_thoai_NR nvarchar(50),
+    ID_he int,
+    Khoa nvarchar(20),
+    Nganh_tuyen_sinh nvarchar(20),
+    Ten_truong_THPT nvarchar(200),
+    Diem1 float,
+    Diem2 float,
+    Diem3 float,
+    Tong_diem float,
+    SBD nvarchar(20),
+    Khoi_thi nvarchar(20),
+    Ngay_dang_ky datetime,
+    Ghi_chu nvarchar(max),
+    Nguon_du_lieu nvarchar(50),
+    UserName_tiep_nhan nvarchar(100),
+    UserID_tiep_nhan int,
+    Da_nhap_truong bit,
+    Dang_ky_hoc bit,
+    So_bang nvarchar(50),
+    ID_khu_vuc_dt int,
+    ID_loai_bang int,
+    ID_truong_tn int,
+    ID_nganh_tn int,
+    Tot_nghiep_nn nvarchar(50),
+    ID_he_tn int,
+    Buoi_hoc nvarchar(50),
+    Chuc_vu nvarchar(100),
+    ID_dan_toc int,
+    ID_quoc_tich int,
+    Hinh_thuc_nop_tien nvarchar(50),
+    So_tien int
 );
 GO
 CREATE TABLE STU_Lop (
     ID_lop int IDENTITY(1,1) PRIMARY KEY,
-    Ten_lop nvarchar(100)
+    Ten_lop nvarchar(100),
+    ID_he int,
+    ID_khoa int,
+    Khoa_hoc int,
+    ID_chuyen_nganh int
 );
 GO
 CREATE TABLE PLAN_CanBo (
@@ -196,6 +254,374 @@ CREATE TABLE NCS_BaoVeDeCuong_DanhGia_HoiDongKin (
     Danh_gia_cb1 bit,
     Ket_luan_hoi_dong bit,
     Y_kien_hoi_dong nvarchar(max)
+);
+GO
+
+-- PhongHocKyTucXa_DAL, GiaPhong_DTO (DanhSachSinhVien_KTX_DataAccess, GiaPhong_DAL), BienLaiThuKhac_DataAccess
+CREATE TABLE KTX_PhongKyTucXa (
+    ID_phong_ktx int IDENTITY(1,1) PRIMARY KEY,
+    So_phong_ktx nvarchar(20),
+    ID_co_so int,
+    ID_nha_ktx int,
+    ID_tang int,
+    Suc_chua int,
+    Thiet_bi nvarchar(500),
+    ID_gioi_tinh int
+);
+GO
+CREATE TABLE KTX_NguoiDung_NhaKTX (
+    ID_nguoi_dung_nha int IDENTITY(1,1) PRIMARY KEY,
+    UserID int,
+    ID_nha_ktx int
+);
+GO
+CREATE TABLE KTX_XetDuyetSinhVien (
+    ID_xet_duyet int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Ngay_xet_duyet datetime
+);
+GO
+CREATE TABLE KTX_DanhSachSinhVien (
+    ID_ds int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    ID_phong_ktx int,
+    Nam_hoc nvarchar(20),
+    Hoc_ky int,
+    Ngay_nhap_phong datetime,
+    Ghi_chu_nhap_phong nvarchar(500),
+    Ngay_tra_phong datetime,
+    Ghi_chu_tra_phong nvarchar(500),
+    Dang_o_KTX bit
+);
+GO
+CREATE TABLE KTX_GiaPhong (
+    ID_Gia int IDENTITY(1,1) PRIMARY KEY,
+    ID_phong_ktx int,
+    Thang int,
+    Nam_hoc nvarchar(20),
+    Gia_phong int,
+    TienPhong_MienGiam int,
+    So_Khoi_Nuoc_MienGiam int,
+    So_Dien_MienGiam int,
+    Ghi_Chu nvarchar(500)
+);
+GO
+CREATE TABLE KTX_SoDienNuoc (
+    ID_dien_nuoc int IDENTITY(1,1) PRIMARY KEY,
+    ID_phong_ktx int,
+    Thang int,
+    Ky int,
+    Nam_hoc nvarchar(20),
+    Chi_so_dien int,
+    Chi_so_nuoc int
+);
+GO
+CREATE TABLE PLAN_PhongHoc (
+    ID_phong int IDENTITY(1,1) PRIMARY KEY,
+    ID_co_so int,
+    ID_nha int,
+    ID_tang int,
+    So_phong nvarchar(20)
+);
+GO
+CREATE TABLE KTX_BienLaiThuKhac (
+    ID_bien_lai int IDENTITY(1,1) PRIMARY KEY,
+    Hoc_ky int,
+    Nam_hoc nvarchar(20),
+    Dot_thu int,
+    Lan_thu int,
+    ID_sv int,
+    Thu_chi bit,
+    So_phieu nvarchar(50),
+    Ngay_thu datetime,
+    Noi_dung nvarchar(500),
+    So_tien int,
+    So_tien_chu nvarchar(500),
+    Ngoai_te nvarchar(20),
+    Huy_phieu bit,
+    Ghi_chu nvarchar(500),
+    Nguoi_thu nvarchar(100),
+    Printed bit,
+    Gian_thu bit,
+    so_phieu_header nvarchar(20),
+    ID_loai int,
+    Ma_don_hang int,
+    So_phieu_main int,
+    Hoc_lai int,
+    Signature nvarchar(max),
+    Hinh_thuc_thu int,
+    Nguoi_huy nvarchar(100),
+    Nguoi_sua_phieu nvarchar(100),
+    Chi_tu_hoa_don bit,
+    Hoa_don_chi nvarchar(100),
+    ID_thi_sinh int,
+    Nam_tuyen_sinh int,
+    Nhap_hoc bit,
+    Loai_thu int,
+    Trang_thai_xuat_HD bit,
+    ID_co_so int,
+    So_phieu_Group int
+);
+GO
+CREATE TABLE KTX_BienLaiThuKhacChiTiet (
+    ID_bien_lai_sub int IDENTITY(1,1) PRIMARY KEY,
+    ID_bien_lai int,
+    ID_thu_chi int,
+    So_tien int
+);
+GO
+-- TheSinhVien_DataAccess, BaoHiem_DataAccess, XuLyViPham_DataAccess, KhungDiemRenLuyen_DataAccess, XacMinhVanBang_DataAccess, HocBong, TongHopKhoanThuNhapTruong_DataAccess
+CREATE TABLE STU_TheSinhVien (
+    ID_the_sv int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Ngay_cap_the_sv datetime,
+    Xin_cap_lai_the_sv bit,
+    Ngay_xin_cap_lai_the_sv datetime
+);
+GO
+CREATE TABLE STU_BaoHiem (
+    ID_bao_hiem int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Nam_hoc nvarchar(20),
+    Dot nvarchar(20),
+    Ma_so_bao_hiem nvarchar(50),
+    Ngay_cap_bao_hiem datetime,
+    Ngay_het_han_bao_hiem datetime,
+    Ly_do nvarchar(500),
+    IDPLAN_ThoiGian_SinhVien_CapNhat_ProfileBaoHiem int,
+    Noi_dang_ky_kham_benh int,
+    Mua_tai_truong bit,
+    Dac_biet bit,
+    CoMa_BHYT_MuangoaiID int
+);
+GO
+CREATE TABLE STU_KhungDiemRenLuyen (
+    ID_khung_rl int IDENTITY(1,1) PRIMARY KEY,
+    Noi_dung_rl nvarchar(500),
+    ID_loai_rl int,
+    Muc_diem1 float,
+    Muc_diem2 float,
+    Ghi_chu nvarchar(500),
+    Giam_diem bit
+);
+GO
+CREATE TABLE STU_XuLyViPham (
+    ID_xu_ly int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    ID_khung_rl int,
+    Hinh_thuc_xl nvarchar(200),
+    Nguoi_phat_hien nvarchar(100),
+    Ngay_phat_hien datetime,
+    Dia_diem nvarchar(200),
+    Hoc_ky int,
+    Nam_hoc nvarchar(20),
+    Diem float,
+    Mo_ta nvarchar(max)
+);
+GO
+CREATE TABLE STU_XacMinhVanBang (
+    ID_van_bang int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Noi_cap nvarchar(200),
+    So_hieu nvarchar(50),
+    So_vao_so nvarchar(50),
+    isDa_xac_minh bit,
+    File_dinh_kem nvarchar(500),
+    Ghi_chu nvarchar(500),
+    He_dt_vb nvarchar(100)
+);
+GO
+CREATE TABLE MARK_MonHoc (
+    ID_mon int IDENTITY(1,1) PRIMARY KEY,
+    Ky_hieu nvarchar(20),
+    Ten_mon nvarchar(200),
+    So_tin_chi float
+);
+GO
+CREATE TABLE MARK_Diem (
+    ID_diem int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    ID_mon int,
+    Hoc_ky int,
+    Nam_hoc nvarchar(20),
+    Diem float
+);
+GO
+CREATE TABLE STU_HocBong_DinhMuc (
+    ID_dinh_muc int IDENTITY(1,1) PRIMARY KEY,
+    PhanLoai int,
+    ID int,
+    ID_xl_hb int,
+    So_tien money
+);
+GO
+CREATE TABLE STU_DM_TienThuong_Khoa (
+    ID_tien_thuong int IDENTITY(1,1) PRIMARY KEY,
+    PhanLoai int,
+    ID int,
+    Nam_hoc nvarchar(20),
+    Hoc_ky int,
+    ID_khoa int,
+    So_tien money
+);
+GO
+CREATE TABLE ACC_ThuChi (
+    ID_thu_chi int IDENTITY(1,1) PRIMARY KEY,
+    Ten_thu_chi nvarchar(200)
+);
+GO
+CREATE TABLE ACC_BienLaiThu (
+    ID_bien_lai int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    Hoc_ky int,
+    Nam_hoc nvarchar(20),
+    So_phieu nvarchar(20),
+    Ngay_thu datetime,
+    Nhap_hoc bit
+);
+GO
+CREATE TABLE ACC_BienLaiThuChiTiet (
+    ID_bien_lai_chi_tiet int IDENTITY(1,1) PRIMARY KEY,
+    ID_bien_lai int,
+    ID_thu_chi int,
+    So_tien money
+);
+GO
+
+-- TUYENSINH_DAL.vb, KhoanNopGiayBao_DataAccess.vb, GiayToNop_DataAccess.vb
+-- (STU_HoSoSinhVien: the columns that STU_XetDuyetHoSo_Insert writes are merged into its CREATE TABLE above.)
+CREATE TABLE STU_HoSoSinhVienTemp (
+    ID_sv int IDENTITY(1,1) PRIMARY KEY,
+    Ma_ho_so nvarchar(20),
+    UserName_tiep_nhan nvarchar(100),
+    Ho_ten nvarchar(100),
+    Ngay_sinh datetime,
+    Nguon_du_lieu nvarchar(50),
+    Nam_nhap_hoc int,
+    ID_gioi_tinh int,
+    ID_tinh_ns int,
+    Dia_chi_tt nvarchar(200),
+    Xa_phuong_tt nvarchar(100),
+    ID_huyen_tt int,
+    ID_tinh_tt int,
+    Dien_thoai_NR nvarchar(50),
+    Dienthoai_canhan nvarchar(50),
+    Diem1 float,
+    Diem2 float,
+    Diem3 float,
+    Tong_diem float,
+    SBD nvarchar(20),
+    Khoi_thi nvarchar(20),
+    Nganh_tuyen_sinh nvarchar(20),
+    ID_Chuyen_nganh int,
+    UserID int,
+    UserID_tiep_nhan int,
+    CMND nvarchar(50),
+    Noi_cap nvarchar(100),
+    Ngay_cap datetime,
+    Email nvarchar(100),
+    Mon1 nvarchar(20),
+    Mon2 nvarchar(20),
+    Mon3 nvarchar(20),
+    Ten_truong_THPT nvarchar(200),
+    Dia_chi_THPT nvarchar(200),
+    Ten_truong_THCS nvarchar(200),
+    Dia_chi_THCS nvarchar(200),
+    Ho_ten_cha nvarchar(100),
+    Dia_chi_bao_tin nvarchar(200),
+    ID_he int,
+    Dienthoai_canhan_cha nvarchar(50),
+    Ngay_dang_ky datetime,
+    Ghi_chu nvarchar(max),
+    Da_nhap_truong bit,
+    Nam_sinh int,
+    Thon_xom nvarchar(100),
+    So_nha nvarchar(100),
+    ID_khu_vuc_TS int,
+    ID_doi_tuong_TS int,
+    Trinh_do_TN nvarchar(50),
+    Khoa nvarchar(20),
+    So_bang nvarchar(50),
+    ID_khu_vuc_dt int,
+    ID_loai_bang int,
+    ID_truong_tn int,
+    ID_nganh_tn int,
+    Dang_ky_hoc bit,
+    Tot_nghiep_nn nvarchar(50),
+    ID_he_tn int,
+    Buoi_hoc nvarchar(50),
+    Chuc_vu nvarchar(100),
+    ID_quoc_tich int,
+    ID_dan_toc int,
+    Hinh_thuc_nop_tien nvarchar(50),
+    So_tien int,
+    Anh varbinary(max),
+    Ma_sv nvarchar(20),
+    Ton_giao nvarchar(100),
+    ID_thanh_phan_xuat_than int,
+    Ngay_vao_doan datetime,
+    Ngay_vao_dang datetime,
+    Que_quan nvarchar(200),
+    ID_doi_tuong_TC int,
+    ID_nhom_doi_tuong int,
+    Doi_tuong_du_thi nvarchar(50),
+    Diem4 float,
+    Xep_loai_hoc_tap nvarchar(50),
+    Xep_loai_hanh_kiem nvarchar(50),
+    Xep_loai_tot_nghiep nvarchar(50),
+    Nam_tot_nghiep int,
+    Diem_thuong float,
+    Ly_do_thuong_diem nvarchar(max),
+    Khen_thuong_ky_luat nvarchar(max),
+    Qua_trinh_HT_LD nvarchar(max),
+    ID_quoc_tich_cha int,
+    ID_dan_toc_cha int,
+    Ton_giao_cha nvarchar(100),
+    Ho_khau_TT_cha nvarchar(200),
+    Hoat_dong_XH_CT_cha nvarchar(max),
+    Ho_ten_me nvarchar(100),
+    ID_quoc_tich_me int,
+    ID_dan_toc_me int,
+    Ton_giao_me nvarchar(100),
+    Ho_khau_TT_me nvarchar(200),
+    Hoat_dong_XH_CT_me nvarchar(max),
+    Ho_ten_vo_chong nvarchar(100),
+    ID_quoc_tich_vo_chong int,
+    ID_dan_toc_vo_chong int,
+    Ton_giao_vo_chong nvarchar(100),
+    Ho_khau_TT_vo_chong nvarchar(200),
+    Hoat_dong_XH_CT_vo_chong nvarchar(max),
+    Ho_ten_nghe_nghiep_anh_em nvarchar(max),
+    Hoten_Order nvarchar(100),
+    Chuyen_nganh_dang_ky nvarchar(100),
+    Lop nvarchar(100),
+    Ngoai_ngu nvarchar(100),
+    Ngay_nhap_hoc datetime,
+    NoiO_hiennay nvarchar(200),
+    Namsinh_cha int,
+    Namsinh_me int,
+    IDCard int
+);
+GO
+CREATE TABLE STU_KhoanNopGiayBao (
+    ID_khoan_nop int IDENTITY(1,1) PRIMARY KEY,
+    Ten_khoan_nop nvarchar(200),
+    Noi_dung nvarchar(500),
+    Nam_nhap_hoc int,
+    ID_he int,
+    Nganh_tuyen_sinh nvarchar(20)
+);
+GO
+CREATE TABLE STU_GiayToNop (
+    ID_giay_to_nop int IDENTITY(1,1) PRIMARY KEY,
+    ID_sv int,
+    ID_giay_to int,
+    Ban_chinh bit,
+    Ban_sao bit,
+    Ghi_chu_nop nvarchar(500),
+    Da_tra bit,
+    Ngay_tra datetime,
+    Ghi_chu_tra nvarchar(500)
 );
 GO
 
