@@ -116,9 +116,13 @@ Public Class SqlEngine
         Return Run(procedure.Statements, bound)
     End Function
 
-    ''' <summary>Runs the statements in order in one transaction and gives each one's result.</summary>
+    ''' <summary>
+    ''' Runs the statements in order in one transaction and gives each one's result. SCOPE_IDENTITY()
+    ''' reads @scope_identity: NULL until an INSERT of this call adds a row, then that row's id.
+    ''' </summary>
     Private Function Run(statements As List(Of String), parameters As Dictionary(Of String, Object)) As List(Of StatementResult)
         Dim results As New List(Of StatementResult)
+        Dim scopeIdentity As Object = DBNull.Value
         SyncLock connection
             Using transaction = connection.BeginTransaction()
                 Try
@@ -129,9 +133,14 @@ Public Class SqlEngine
                             For Each parameter In parameters
                                 command.Parameters.Add(New SqliteParameter(parameter.Key, parameter.Value))
                             Next
+                            command.Parameters.Add(New SqliteParameter("@scope_identity", scopeIdentity))
                             Using reader = command.ExecuteReader()
                                 results.Add(ReadResult(reader))
                             End Using
+                            If statement.TrimStart().StartsWith("INSERT", StringComparison.OrdinalIgnoreCase) AndAlso results.Last().RowCount > 0 Then
+                                command.CommandText = "SELECT last_insert_rowid()"
+                                scopeIdentity = command.ExecuteScalar()
+                            End If
                         End Using
                     Next
                     transaction.Commit()
@@ -320,7 +329,7 @@ Public Class SqlEngine
         Select Case name.ToUpperInvariant()
             Case "GETDATE" : Return "(datetime('now','localtime'))"
             Case "ISNULL" : Return "IFNULL(" & Translate(arguments) & ")"
-            Case "SCOPE_IDENTITY" : Return "last_insert_rowid()"
+            Case "SCOPE_IDENTITY" : Return "@scope_identity"
             Case "LEN" : Return "length(" & Translate(arguments) & ")"
             Case "YEAR", "MONTH", "DAY" : Return "CAST(strftime('" & DateParts(name) & "', " & Translate(arguments) & ") AS INTEGER)"
             Case "CONCAT" : Return "(" & String.Join(" || ", SplitTopLevel(arguments, ","c).Select(Function(a) "IFNULL(" & Translate(a) & ",'')")) & ")"
