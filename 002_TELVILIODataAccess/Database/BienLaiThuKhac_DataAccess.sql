@@ -71,6 +71,6 @@ BEGIN
     INSERT INTO KTX_BienLaiThuKhacChiTiet (ID_bien_lai, ID_thu_chi, So_tien)
     SELECT @ID_bien_lai, @ID_thu_chi, @So_tien
     WHERE EXISTS (SELECT 1 FROM KTX_BienLaiThuKhac WHERE ID_bien_lai = @ID_bien_lai);
-    SELECT CASE WHEN @@ROWCOUNT = 0 THEN 0 ELSE SCOPE_IDENTITY() END;
+    SELECT SCOPE_IDENTITY();
 END
 GO

@@ -49,6 +49,6 @@ BEGIN
     SELECT @ID_thiet_bi, @ID_phong_ktx, @So_luong, @Don_gia
     WHERE NOT EXISTS (SELECT 1 FROM KTX_DanhMuc_ThietBi_Phong
                       WHERE ID_thiet_bi = @ID_thiet_bi AND ID_phong_ktx = @ID_phong_ktx);
-    SELECT CASE WHEN @@ROWCOUNT = 0 THEN 0 ELSE SCOPE_IDENTITY() END;
+    SELECT SCOPE_IDENTITY();
 END
 GO

@@ -490,7 +490,7 @@ BEGIN
     INSERT INTO TS_ToChucThi (Nam_tuyen_sinh, ID_he, Dot_thi, ID_mon, Ngay_thi, Thoi_gian_lam_bai, ID_hinh_thuc_thi, Locked, Thoi_gian_thi_mon)
     SELECT @Nam_tuyen_sinh, @ID_he, @Dot_thi, @ID_mon, @Ngay_thi, @Thoi_gian_lam_bai, @ID_hinh_thuc_thi, @Locked, @Thoi_gian_thi_mon
     WHERE NOT EXISTS (SELECT 1 FROM TS_ToChucThi t WHERE t.Nam_tuyen_sinh = @Nam_tuyen_sinh AND t.ID_he = @ID_he AND t.Dot_thi = @Dot_thi AND t.ID_mon = @ID_mon);
-    SELECT SCOPE_IDENTITY() WHERE @@ROWCOUNT > 0;
+    SELECT SCOPE_IDENTITY();
 END
 GO
 
@@ -528,7 +528,7 @@ BEGIN
     INSERT INTO TS_ToChucThiChiTiet (Nam_tuyen_sinh, ID_he, Dot_thi, ID_thi_sinh, So_bao_danh, Ghi_chu_thi)
     SELECT @Nam_tuyen_sinh, @ID_he, @Dot_thi, @ID_thi_sinh, @So_bao_danh, @Ghi_chu_thi
     WHERE NOT EXISTS (SELECT 1 FROM TS_ToChucThiChiTiet c WHERE c.Nam_tuyen_sinh = @Nam_tuyen_sinh AND c.ID_he = @ID_he AND c.Dot_thi = @Dot_thi AND c.ID_thi_sinh = @ID_thi_sinh);
-    SELECT SCOPE_IDENTITY() WHERE @@ROWCOUNT > 0;
+    SELECT SCOPE_IDENTITY();
 END
 GO
 
@@ -638,7 +638,7 @@ BEGIN
     SELECT @ID_thi_TS, @ID_thi_TS_chi_tiet, @Mien_thi, @Ghi_chu_phong_thi
     WHERE NOT EXISTS (SELECT 1 FROM TS_ToChucThiChiTiet_GanPhong g
         WHERE g.ID_thi_TS = @ID_thi_TS AND g.ID_thi_TS_chi_tiet = @ID_thi_TS_chi_tiet);
-    SELECT SCOPE_IDENTITY() WHERE @@ROWCOUNT > 0;
+    SELECT SCOPE_IDENTITY();
 END
 GO
 

@@ -63,7 +63,7 @@ BEGIN
     SELECT @ID_sv, @ID_phong_ktx, @Nam_hoc, @Hoc_ky, 0
     WHERE NOT EXISTS (SELECT 1 FROM KTX_DanhSachSinhVien
                       WHERE ID_sv = @ID_sv AND Nam_hoc = @Nam_hoc AND Hoc_ky = @Hoc_ky);
-    SELECT CASE WHEN @@ROWCOUNT = 0 THEN 0 ELSE SCOPE_IDENTITY() END;
+    SELECT SCOPE_IDENTITY();
 END
 GO
 
@@ -195,7 +195,7 @@ BEGIN
         ISNULL(@So_Dien_MienGiam, 0), @Ghi_Chu
     WHERE NOT EXISTS (SELECT 1 FROM KTX_GiaPhong
                       WHERE ID_phong_ktx = @ID_phong_ktx AND Thang = @Thang AND ISNULL(Nam_hoc, '') = ISNULL(@Nam_hoc, ''));
-    SELECT CASE WHEN @@ROWCOUNT = 0 THEN 0 ELSE SCOPE_IDENTITY() END;
+    SELECT SCOPE_IDENTITY();
 END
 GO
 
@@ -246,7 +246,7 @@ BEGIN
     SELECT @ID_phong_ktx, @Thang, @Ky, @Nam_hoc, @Chi_so_dien, @Chi_so_nuoc
     WHERE NOT EXISTS (SELECT 1 FROM KTX_SoDienNuoc
                       WHERE ID_phong_ktx = @ID_phong_ktx AND Thang = @Thang AND Ky = @Ky AND Nam_hoc = @Nam_hoc);
-    SELECT CASE WHEN @@ROWCOUNT = 0 THEN 0 ELSE SCOPE_IDENTITY() END;
+    SELECT SCOPE_IDENTITY();
 END
 GO
 

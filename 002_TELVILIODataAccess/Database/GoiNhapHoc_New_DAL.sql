@@ -122,7 +122,7 @@ BEGIN
     SELECT @ID_sv, @ID_lop, @Mat_khau, @Active, @Da_tot_nghiep, @Ngoai_ngan_sach
     WHERE @ID_sv IS NOT NULL
         AND NOT EXISTS (SELECT 1 FROM STU_DanhSach WHERE ID_sv = @ID_sv AND ID_lop = @ID_lop);
-    SELECT CASE WHEN @@ROWCOUNT > 0 THEN SCOPE_IDENTITY() ELSE 0 END;
+    SELECT SCOPE_IDENTITY();
 END
 GO
 CREATE PROCEDURE STU_Update_GoiNhapHoc_GNH
@@ -178,7 +178,7 @@ BEGIN
     SELECT @ID_sv, @ID_giay_to, @Ghi_chu_nop, @Ghi_chu_tra, @Da_tra, @Ngay_tra, @Ban_chinh, @Ban_sao
     WHERE @ID_sv IS NOT NULL
         AND NOT EXISTS (SELECT 1 FROM STU_GiayToNop WHERE ID_sv = @ID_sv AND ID_giay_to = @ID_giay_to);
-    SELECT CASE WHEN @@ROWCOUNT > 0 THEN SCOPE_IDENTITY() ELSE 0 END;
+    SELECT SCOPE_IDENTITY();
 END
 GO
 CREATE PROCEDURE STU_HoSoNop_Update_GNH
@@ -417,6 +417,6 @@ BEGIN
         @So_thang_da_o, @Ho_ten, @Lop
     WHERE NOT EXISTS (SELECT 1 FROM KTX_DanhSachSinhVien
         WHERE ID_sv = @ID_sv AND Nam_hoc = @Nam_hoc AND Hoc_ky = @Ky);
-    SELECT CASE WHEN @@ROWCOUNT > 0 THEN SCOPE_IDENTITY() ELSE 0 END;
+    SELECT SCOPE_IDENTITY();
 END
 GO
