@@ -115,7 +115,7 @@ END
 GO
 CREATE PROCEDURE STU_Xoa_BHYT
     @ID_sv int,
-    @nam_hoc nvarchar(20)
+    @nam_hoc nvarchar(20) = NULL
 AS
 BEGIN
     DELETE FROM STU_BaoHiem WHERE ID_sv = @ID_sv AND Nam_hoc = @nam_hoc;

@@ -13,7 +13,7 @@ GO
 -- Residents of one term with what they have paid on the dormitory's other-fee receipts of that
 -- term (cancelled receipts left out).
 CREATE PROCEDURE STU_DanhSachSinhVienKTX_NopTien_Load
-    @Nam_Hoc nvarchar(20),
+    @Nam_Hoc nvarchar(20) = NULL,
     @Hoc_ky int
 AS
 BEGIN
@@ -35,7 +35,7 @@ CREATE PROCEDURE STU_DanhSachSinhVienKTX_Load_List
     @ID_nha_ktx int = 0,
     @ID_tang int = 0,
     @So_phong_ktx nvarchar(20) = NULL,
-    @Nam_hoc nvarchar(20),
+    @Nam_hoc nvarchar(20) = NULL,
     @Dang_KTX bit
 AS
 BEGIN
@@ -140,7 +140,7 @@ GO
 -- the month before in the same school year and no later term (none found: the month counts 0).
 CREATE PROCEDURE rpt_TienDienNuoc_KTX
     @Ky int,
-    @Nam_hoc nvarchar(20)
+    @Nam_hoc nvarchar(20) = NULL
 AS
 BEGIN
     SELECT p.ID_phong_ktx, p.So_phong_ktx, COUNT(*) AS So_thang,
@@ -172,7 +172,7 @@ GO
 CREATE PROCEDURE STU_SoDienNuoc_KTX_Load
     @Thang int,
     @Ky int,
-    @Nam_hoc nvarchar(20)
+    @Nam_hoc nvarchar(20) = NULL
 AS
 BEGIN
     SELECT p.ID_phong_ktx, p.So_phong_ktx, s.ID_dien_nuoc, s.Thang, s.Ky, s.Nam_hoc, s.Chi_so_dien, s.Chi_so_nuoc

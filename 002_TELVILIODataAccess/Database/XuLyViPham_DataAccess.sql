@@ -13,7 +13,7 @@ END
 GO
 CREATE PROCEDURE STU_XuLyViPham_HienThi_DanhSach
     @Hoc_ky int,
-    @Nam_hoc nvarchar(20)
+    @Nam_hoc nvarchar(20) = NULL
 AS
 BEGIN
     SELECT v.*, s.Ma_sv, s.Ho_ten, s.ID_lop, k.Noi_dung_rl
@@ -26,7 +26,7 @@ END
 GO
 CREATE PROCEDURE STU_XuLyViPham_HienThi_SinhVien
     @Hoc_ky int,
-    @Nam_hoc nvarchar(20),
+    @Nam_hoc nvarchar(20) = NULL,
     @ID_sv int
 AS
 BEGIN
@@ -39,7 +39,7 @@ END
 GO
 CREATE PROCEDURE STU_XuLyViPham_TongHop
     @Hoc_ky int,
-    @Nam_hoc nvarchar(20),
+    @Nam_hoc nvarchar(20) = NULL,
     @ID_lops nvarchar(max) = NULL
 AS
 BEGIN
