@@ -8,7 +8,7 @@ CREATE PROCEDURE STU_KTX_ThietBi_Phong_YeuCauSua_CapNhat
     @ID_yeu_cau int,
     @isDa_sua bit,
     @ID_cb nvarchar(20) = NULL,
-    @Ngay_hoan_thanh date = NULL,
+    @Ngay_hoan_thanh datetime2 = NULL,
     @Ghi_chu nvarchar(500) = NULL
 AS
 BEGIN
