@@ -224,8 +224,13 @@ Public Class SqlEngine
     ''' <summary>A sent value as SQLite stores the declared type: Long, 0/1, Double, date text, Byte() or String.</summary>
     Private Shared Function ToParameterValue(value As Object, sqlType As String) As Object
         If value Is Nothing OrElse IsDBNull(value) Then Return DBNull.Value
+        ' As on SQL Server, empty text is 0 for a number and 1900-01-01 for a date.
+        Dim kind = TypeKind(sqlType)
+        If TypeOf value Is String AndAlso CStr(value).Trim() = "" AndAlso kind <> "nvarchar" AndAlso kind <> "varbinary" Then
+            value = If(kind = "datetime", "1900-01-01", "0")
+        End If
         Try
-            Select Case TypeKind(sqlType)
+            Select Case kind
                 Case "int", "bigint" : Return Convert.ToInt64(value, CultureInfo.InvariantCulture)
                 Case "bit"
                     Dim flag As Boolean
