@@ -31,9 +31,13 @@ Public Class ChotTienPhongTests
             Assert.Equal(2, dal.ChotTienPhong(Nothing, New Date(y, 12, 31), 1, nh))
             Assert.Equal(1, dal.CheckThoiGian(1, nh))
             Assert.Equal({"4/1900000/False", "3/1400000/False"}, charged())
-            Dim sv1 = CStr(dal.Load(1, nh).Rows(0)("ID_sv"))
+            Dim sv1 = CStr(dal.Load(1, nh).Rows(0)("ID_sv")), sv2 = CStr(dal.Load(1, nh).Rows(1)("ID_sv"))
+            ' Closing student 2 alone from 1 December leaves student 1 as he was.
+            Assert.Equal(1, dal.ChotTienPhong(New Date(y, 12, 1), New Date(y, 12, 31), 1, nh, sv2))
+            Assert.Equal({"4/1900000/False", "1/500000/False"}, charged())
             Assert.Equal(1, dal.Unlock_Lock(1, nh, sv1, True))
             Assert.Equal(2, dal.CheckThoiGian(1, nh))
+            Assert.Equal(1, dal.CheckThoiGian(1, nh, sv2))
             ' Closing again from 1 November recomputes student 2 only.
             Assert.Equal(1, dal.ChotTienPhong(New Date(y, 11, 1), New Date(y, 12, 31), 1, nh))
             Assert.Equal({"4/1900000/True", "2/1000000/False"}, charged())

@@ -32,7 +32,7 @@ Public Class ChotTienPhong_DataAccess
                 args(2) = New SqlClient.SqlParameter("ID_svs", ID_svs)
                 Return TELVILIOConnect.Connect.ExecuteSP("STU_KTX_TienPhong_CheckThoiGian", args)
             Else
-                Return New API.API_KTX.CallApi("Api/ChotTienPhong/CheckThoiGian?Hoc_ky_chot=" & Hoc_ky & "&Nam_hoc_chot=" & Nam_hoc, "", 1).Identity
+                Return New API.API_KTX.CallApi("Api/ChotTienPhong/CheckThoiGian?Hoc_ky_chot=" & Hoc_ky & "&Nam_hoc_chot=" & Nam_hoc & "&ID_svs=" & ID_svs, "", 1).Identity
             End If
         Catch ex As Exception
             Throw ex
@@ -71,7 +71,7 @@ Public Class ChotTienPhong_DataAccess
                 Else
                     Tu_ngay_thu_string = Tu_ngay_thu.Value.ToString("yyyy-MM-dd")
                 End If
-                Return New API.API_KTX.CallApi("Api/ChotTienPhong/ChotTienPhong?Tu_ngay_thu=" & Tu_ngay_thu_string & "&Ngay_chot=" & Ngay_chot.ToString("yyyy-MM-dd") & "&Hoc_ky_chot=" & Hoc_ky & "&Nam_hoc_chot=" & Nam_hoc, "", 1).Identity
+                Return New API.API_KTX.CallApi("Api/ChotTienPhong/ChotTienPhong?Tu_ngay_thu=" & Tu_ngay_thu_string & "&Ngay_chot=" & Ngay_chot.ToString("yyyy-MM-dd") & "&Hoc_ky_chot=" & Hoc_ky & "&Nam_hoc_chot=" & Nam_hoc & "&ID_svs=" & ID_svs, "", 1).Identity
             End If
         Catch ex As Exception
             Throw ex
