@@ -31,7 +31,7 @@ Public Class ChotTienPhongTests
             Assert.Equal(2, dal.ChotTienPhong(Nothing, New Date(y, 12, 31), 1, nh))
             Assert.Equal(1, dal.CheckThoiGian(1, nh))
             Assert.Equal({"4/1900000/False", "3/1400000/False"}, charged())
-            Dim sv1 = CStr(dal.Load(1, nh).Rows(0)("ID_sv")), sv2 = CStr(dal.Load(1, nh).Rows(1)("ID_sv"))
+            Dim closed = dal.Load(1, nh).Rows, sv1 = CStr(closed(0)("ID_sv")), sv2 = CStr(closed(1)("ID_sv"))
             ' Closing student 2 alone from 1 December leaves student 1 as he was.
             Assert.Equal(1, dal.ChotTienPhong(New Date(y, 12, 1), New Date(y, 12, 31), 1, nh, sv2))
             Assert.Equal({"4/1900000/False", "1/500000/False"}, charged())
