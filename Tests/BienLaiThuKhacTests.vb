@@ -47,7 +47,7 @@ Public Class BienLaiThuKhacTests
     <Fact>
     Public Sub A_line_is_refused_without_its_receipt()
         Assert.Equal(0, Line(987654, 1, 10))
-        Dim b = dal.BienLaiThuKhac_Insert(New TELVILIOBienLaiThuKhac With {.Nam_hoc = "2063-2064", .So_tien = 5})
+        Dim b = dal.BienLaiThuKhac_Insert(New TELVILIOBienLaiThuKhac With {.Nam_hoc = "2063-2064", .So_tien = 5, .Ngay_thu = Nothing})
         Assert.Equal(1, dal.BienLaiThuKhac_Delete(b))
         Assert.Equal(0, Line(b, 1, 5))
     End Sub
