@@ -92,6 +92,9 @@ Public Class GoiNhapHocTests
         Assert.Equal(2, dal.InPhieu_NhapTruong_HS(CStr(ids(0))).Rows.Count)
         Dim tk = dal.Load_TK_SinhVienDangKy_TheoNganh("2031").Rows(0)
         Assert.Equal({3, 2, 2}, {CInt(tk("So_trung_tuyen")), CInt(tk("So_dang_ky")), CInt(tk("So_nhap_truong"))})
+        ' all three registered on 1 July
+        Assert.Equal(3, CInt(dal.Load_TK_SinhVienDangKy_TheoNganh("2031", New Date(2031, 7, 1), New Date(2031, 7, 1)).Rows(0)("So_trung_tuyen")))
+        Assert.Equal(0, dal.Load_TK_SinhVienDangKy_TheoNganh("2031", New Date(2031, 7, 2)).Rows.Count)
         Assert.Equal(3, dal.Load_DanhSach_InGiayBao("2031", 1).Rows.Count)
         Assert.Equal(2, dal.Load_GiayTo_InGiayBao("2031", 1).Rows.Count)
         Assert.Equal(1, dal.Load_KhoanNop_InGiayBao("2031", 1).Rows.Count)
@@ -118,6 +121,7 @@ Public Class GoiNhapHocTests
         Assert.False(CBool(r2("Da_nhap_truong")))
         Assert.True(IsDBNull(r2("Lop")))
         Assert.Equal(0, da.STU_HoSoSinhVien_SelectOne("999999").Rows.Count)
+        Assert.Equal(0, da.Load_TK_SinhVienDangKy_TheoNganh("2032", Den_ngay:=New Date(2032, 6, 30)).Rows.Count)
     End Sub
 
     <Fact>

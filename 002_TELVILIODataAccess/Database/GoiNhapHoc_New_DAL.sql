@@ -318,7 +318,9 @@ BEGIN
 END
 GO
 CREATE PROCEDURE STU_TK_SinhVienDangKy_TheoNganh
-    @Nam_nhap_hoc int = NULL
+    @Nam_nhap_hoc int = NULL,
+    @Tu_ngay datetime = NULL,
+    @Den_ngay datetime = NULL
 AS
 BEGIN
     SELECT Nganh_tuyen_sinh, COUNT(*) AS So_trung_tuyen,
@@ -326,6 +328,7 @@ BEGIN
         SUM(CASE WHEN Da_nhap_truong = 1 THEN 1 ELSE 0 END) AS So_nhap_truong
     FROM STU_HoSoSinhVien
     WHERE Nam_nhap_hoc = @Nam_nhap_hoc
+        AND (@Tu_ngay IS NULL OR Ngay_dang_ky >= @Tu_ngay) AND (@Den_ngay IS NULL OR Ngay_dang_ky <= @Den_ngay)
     GROUP BY Nganh_tuyen_sinh
     ORDER BY Nganh_tuyen_sinh;
 END

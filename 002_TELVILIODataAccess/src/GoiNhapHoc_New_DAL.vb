@@ -472,12 +472,14 @@ Public Class GoiNhapHoc_New_DAL
     End Function
 
     ''' <summary>
-    ''' Only Nam_nhap_hoc is sent to the procedure.
+    ''' An unset Tu_ngay or Den_ngay is sent as NULL and leaves that end of the range open.
     ''' </summary>
     Public Function Load_TK_SinhVienDangKy_TheoNganh(ByVal Nam_nhap_hoc As String, Optional ByVal Tu_ngay As Date = Nothing, Optional ByVal Den_ngay As Date = Nothing) As DataTable
         Try
-            Dim param(0) As SqlParameter
+            Dim param(2) As SqlParameter
             param(0) = New SqlParameter("@Nam_nhap_hoc", Nam_nhap_hoc)
+            param(1) = New SqlParameter("@Tu_ngay", If(Tu_ngay = Nothing, DBNull.Value, CObj(Tu_ngay)))
+            param(2) = New SqlParameter("@Den_ngay", If(Den_ngay = Nothing, DBNull.Value, CObj(Den_ngay)))
             Return Connect.SelectTableSP("STU_TK_SinhVienDangKy_TheoNganh", param)
         Catch ex As Exception
             Throw ex

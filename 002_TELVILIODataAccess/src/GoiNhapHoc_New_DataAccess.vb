@@ -362,8 +362,10 @@ Public Class GoiNhapHoc_New_DataAccess
 
     Public Function Load_TK_SinhVienDangKy_TheoNganh(ByVal Nam_nhap_hoc As String, Optional ByVal Tu_ngay As Date = Nothing, Optional ByVal Den_ngay As Date = Nothing) As DataTable
         Try
-            Dim Params(0) As SqlParameter
+            Dim Params(2) As SqlParameter
             Params(0) = New SqlParameter("@Nam_nhap_hoc", Nam_nhap_hoc)
+            Params(1) = New SqlParameter("@Tu_ngay", If(Tu_ngay = Nothing, DBNull.Value, CObj(Tu_ngay)))
+            Params(2) = New SqlParameter("@Den_ngay", If(Den_ngay = Nothing, DBNull.Value, CObj(Den_ngay)))
             Return Connect.SelectTableSP("STU_TK_SinhVienDangKy_TheoNganh", Params)
         Catch ex As Exception : Throw ex
         End Try
