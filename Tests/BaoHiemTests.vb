@@ -25,6 +25,8 @@ Public Class BaoHiemTests
         Assert.True(id1 > 0)
         Assert.True(bh.Cap_Nhat_Chua_Co_BHYT(Card("B2", "30", "G")) > id1)
         Assert.Equal(id1, bh.Cap_Nhat_BHYT(Card("B1", "30", "K")))
+        ' a card with no school year is refused, not counted as updated
+        Assert.Throws(Of NullReferenceException)(Function() bh.Cap_Nhat_BHYT(Card("B1", Nothing, "L")))
         Assert.Equal("B1K,B2G", Codes(bh.STU_HoSoSinhVien_DanhSachCoBaoHiem("30")))
         Assert.Equal("B2G", Codes(bh.STU_BaoHiem_DanhSachKhongMuaTaiTruong("30")))
         Assert.Equal(0, bh.STU_HoSoSinhVien_DanhSachChuaCoBaoHiem("30").Select("Ma_sv < 'B3'").Length)

@@ -22,6 +22,7 @@ Public Class DanhSachSinhVien_KTX_DataAccess
             param(0) = New SqlClient.SqlParameter("@ID_sv", ID_sv)
             Return ExecuteSP("STU_KTX_Xet_duyet", param)
         Catch ex As Exception
+            Throw ex
         End Try
     End Function
 
@@ -31,6 +32,7 @@ Public Class DanhSachSinhVien_KTX_DataAccess
             param(0) = New SqlClient.SqlParameter("@ID_sv", ID_sv)
             Return ExecuteSP("STU_KTX_Huy_duyet", param)
         Catch ex As Exception
+            Throw ex
         End Try
     End Function
 

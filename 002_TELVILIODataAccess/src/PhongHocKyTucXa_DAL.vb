@@ -79,13 +79,13 @@ Public Class PhongHocKyTucXa_DAL
                 Return Connect.ExecuteSP("STU_PhongKyTucXa_Insert", list)
             Else
                 Dim list(6) As OracleParameter
-                list(0) = New OracleParameter("@ID_co_so", obj.ID_co_so)
-                list(1) = New OracleParameter("@ID_nha_ktx", obj.ID_nha_ktx)
-                list(2) = New OracleParameter("@ID_tang", obj.ID_tang)
-                list(3) = New OracleParameter("@So_phong_ktx", obj.So_phong_ktx)
-                list(4) = New OracleParameter("@Suc_chua", obj.Suc_chua)
-                list(5) = New OracleParameter("@Thiet_bi", obj.Thiet_bi)
-                list(6) = New OracleParameter("@ID_gioi_tinh", obj.ID_gioi_tinh)
+                list(0) = New OracleParameter(":ID_co_so", obj.ID_co_so)
+                list(1) = New OracleParameter(":ID_nha_ktx", obj.ID_nha_ktx)
+                list(2) = New OracleParameter(":ID_tang", obj.ID_tang)
+                list(3) = New OracleParameter(":So_phong_ktx", obj.So_phong_ktx)
+                list(4) = New OracleParameter(":Suc_chua", obj.Suc_chua)
+                list(5) = New OracleParameter(":Thiet_bi", obj.Thiet_bi)
+                list(6) = New OracleParameter(":ID_gioi_tinh", obj.ID_gioi_tinh)
                 Return Connect.ExecuteSP("STU_PhongKyTucXa_Insert", list)
             End If
         Catch ex As Exception
@@ -113,14 +113,14 @@ Public Class PhongHocKyTucXa_DAL
                 Return Connect.ExecuteSP("STU_PhongKyTucXa_Update", list)
             Else
                 Dim list(7) As OracleParameter
-                list(0) = New OracleParameter("@ID_co_so", obj.ID_co_so)
-                list(1) = New OracleParameter("@ID_phong_ktx", ID_phong_ktx)
-                list(2) = New OracleParameter("@ID_nha_ktx", obj.ID_nha_ktx)
-                list(3) = New OracleParameter("@ID_tang", obj.ID_tang)
-                list(4) = New OracleParameter("@So_phong_ktx", obj.So_phong_ktx)
-                list(5) = New OracleParameter("@Suc_chua", obj.Suc_chua)
-                list(6) = New OracleParameter("@Thiet_bi", obj.Thiet_bi)
-                list(7) = New OracleParameter("@ID_gioi_tinh", obj.ID_gioi_tinh)
+                list(0) = New OracleParameter(":ID_co_so", obj.ID_co_so)
+                list(1) = New OracleParameter(":ID_phong_ktx", ID_phong_ktx)
+                list(2) = New OracleParameter(":ID_nha_ktx", obj.ID_nha_ktx)
+                list(3) = New OracleParameter(":ID_tang", obj.ID_tang)
+                list(4) = New OracleParameter(":So_phong_ktx", obj.So_phong_ktx)
+                list(5) = New OracleParameter(":Suc_chua", obj.Suc_chua)
+                list(6) = New OracleParameter(":Thiet_bi", obj.Thiet_bi)
+                list(7) = New OracleParameter(":ID_gioi_tinh", obj.ID_gioi_tinh)
                 Return Connect.ExecuteSP("STU_PhongKyTucXa_Update", list)
             End If
         Catch ex As Exception

@@ -531,7 +531,7 @@ Public Class TUYENSINH_DAL
             Else
                 Dim arrParSQL(0) As OracleParameter
                 arrParSQL(0) = New OracleParameter(":ID_sv", ID_sv)
-                Return TELVILIOConnect.Connect.ExecuteSP("STU_HoSoSinhVienTemp_Delete", arrParSQL)
+                Return TELVILIOConnect.Connect.ExecuteSP("STU_HoSoSinhVien_Delete", arrParSQL)
             End If
 
         Catch ex As Exception

@@ -58,7 +58,7 @@ Namespace Global.TELVILIO
                 Dim value As Integer = ExecuteSP("STU_Update_BHYT", parameter)
                 Return value
             Catch ex As Exception
-
+                Throw ex
             End Try
         End Function
         Public Function Cap_Nhat_Chua_Co_BHYT(ByVal obj As BaoHiem) As Integer
