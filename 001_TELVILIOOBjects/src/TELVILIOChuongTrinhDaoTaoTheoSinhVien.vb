@@ -1,5 +1,5 @@
 ''' <summary>
-''' Keeps TELVILIODanhSachSinhVien entries in an untyped ArrayList. Add and the indexers accept Nothing and
+''' Keeps TELVILIODanhSachSinhVien entries in an untyped ArrayList. Add and the indexer accept Nothing and
 ''' duplicates without checking.
 ''' </summary>
 Public Class TELVILIOChuongTrinhDaoTaoTheoSinhVien
@@ -31,24 +31,12 @@ Public Class TELVILIOChuongTrinhDaoTaoTheoSinhVien
         End Get
     End Property
 
-    Default Public Property r(idx As Integer) As TELVILIODanhSachSinhVien
+    Default Public Property Item(idx As Integer) As TELVILIODanhSachSinhVien
         Get
             Return CType(Me.mChuongTrinhDaoTaoTheoSinhVien.Item(idx), TELVILIODanhSachSinhVien)
         End Get
         Set(value As TELVILIODanhSachSinhVien)
             Me.mChuongTrinhDaoTaoTheoSinhVien.Item(idx) = value
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' The same entries as r, under the name that the other version of this class gave its indexer.
-    ''' </summary>
-    Public Property Item(ByVal idx As Integer) As TELVILIODanhSachSinhVien
-        Get
-            Return r(idx)
-        End Get
-        Set(ByVal Value As TELVILIODanhSachSinhVien)
-            r(idx) = Value
         End Set
     End Property
 

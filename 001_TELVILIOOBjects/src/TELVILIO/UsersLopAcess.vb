@@ -16,15 +16,15 @@ Public Class UsersLopAcess
     ''' Takes a list position, not a class ID; an invalid position throws
     ''' ArgumentOutOfRangeException.
     ''' </summary>
-    Public Sub Remove(ByVal idx_quyen As Integer)
-        mUsersLopAcess.RemoveAt(idx_quyen)
+    Public Sub Remove(ByVal idx As Integer)
+        mUsersLopAcess.RemoveAt(idx)
     End Sub
     Public ReadOnly Property Count() As Integer
         Get
             Return mUsersLopAcess.Count
         End Get
     End Property
-    Default Public Property af(ByVal idx As Integer) As Integer
+    Default Public Property Item(ByVal idx As Integer) As Integer
         Get
             Return CInt(mUsersLopAcess(idx))
         End Get
