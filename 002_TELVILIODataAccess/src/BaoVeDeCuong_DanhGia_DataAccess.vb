@@ -29,8 +29,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
             arr(5) = New SqlParameter("@Danh_gia_cb5", obj.Danh_gia_cb5)
             arr(6) = New SqlParameter("@Ket_luan_hoi_dong", obj.Ket_luan_hoi_dong)
             arr(7) = New SqlParameter("@Y_kien_hoi_dong", obj.Y_kien_hoi_dong)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_Insert", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_Insert", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -49,8 +48,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
             arr(6) = New SqlParameter("@Danh_gia_cb5", obj.Danh_gia_cb5)
             arr(7) = New SqlParameter("@Ket_luan_hoi_dong", obj.Ket_luan_hoi_dong)
             arr(8) = New SqlParameter("@Y_kien_hoi_dong", obj.Y_kien_hoi_dong)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_Update", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_Update", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -62,8 +60,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
         Try
             Dim arr(0) As SqlParameter
             arr(0) = New SqlParameter("@ID_hoi_dong_danh_gia_de_cuong", ID_hoi_dong_danh_gia_de_cuong)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_Delete", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_Delete", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -75,9 +72,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
         Try
             Dim arr(0) As SqlParameter
             arr(0) = New SqlParameter("@ID_sv", ID_sv)
-            Dim dt As DataTable
-            dt = Connect.SelectTableSP("NCS_BaoVeDeCuong_DanhGia_Load", arr)
-            Return dt
+            Return Connect.SelectTableSP("NCS_BaoVeDeCuong_DanhGia_Load", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -88,8 +83,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
             arr(0) = New SqlParameter("@ID_sv", ID_sv)
             ' The Integer from ExecuteSP is converted to Boolean on return: 0 gives False, and
             ' any other value gives True.
-            Dim x As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDong_CheckDanhGia", arr)
-            Return x
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDong_CheckDanhGia", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -106,8 +100,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
             arr(1) = New SqlParameter("@Danh_gia_cb1", obj.Danh_gia_cb1)
             arr(2) = New SqlParameter("@Ket_luan_hoi_dong", obj.Ket_luan_hoi_dong)
             arr(3) = New SqlParameter("@Y_kien_hoi_dong", obj.Y_kien_hoi_dong)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Insert", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Insert", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -120,8 +113,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
             arr(2) = New SqlParameter("@Danh_gia_cb1", obj.Danh_gia_cb1)
             arr(3) = New SqlParameter("@Ket_luan_hoi_dong", obj.Ket_luan_hoi_dong)
             arr(4) = New SqlParameter("@Y_kien_hoi_dong", obj.Y_kien_hoi_dong)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Update", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Update", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -130,8 +122,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
         Try
             Dim arr(0) As SqlParameter
             arr(0) = New SqlParameter("@ID_hoi_dong_danh_gia_de_cuong", ID_hoi_dong_danh_gia_de_cuong)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Delete", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Delete", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -140,9 +131,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
         Try
             Dim arr(0) As SqlParameter
             arr(0) = New SqlParameter("@ID_sv", ID_sv)
-            Dim dt As DataTable
-            dt = Connect.SelectTableSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Load", arr)
-            Return dt
+            Return Connect.SelectTableSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_Load", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -153,8 +142,7 @@ Public Class BaoVeDeCuong_DanhGia_DataAccess
             arr(0) = New SqlParameter("@ID_sv", ID_sv)
             ' Same conversion as BaoVeDeCuong_DanhGia_HoiDong_CheckDanhGia: only a result of 0
             ' returns False.
-            Dim x As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_CheckDanhGia", arr)
-            Return x
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_DanhGia_HoiDongKin_CheckDanhGia", arr)
         Catch ex As Exception
             Throw ex
         End Try

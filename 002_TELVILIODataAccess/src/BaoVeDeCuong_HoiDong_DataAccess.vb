@@ -75,8 +75,7 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
             arr(47) = New SqlParameter("@Ngan_hang_cb5", obj.Ngan_hang_cb5)
             arr(48) = New SqlParameter("@So_tai_khoan_cb5", obj.So_tai_khoan_cb5)
             arr(49) = New SqlParameter("@Ma_so_thue_cb5", obj.Ma_so_thue_cb5)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDong_Insert", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDong_Insert", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -141,8 +140,7 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
             arr(48) = New SqlParameter("@Ngan_hang_cb5", obj.Ngan_hang_cb5)
             arr(49) = New SqlParameter("@So_tai_khoan_cb5", obj.So_tai_khoan_cb5)
             arr(50) = New SqlParameter("@Ma_so_thue_cb5", obj.Ma_so_thue_cb5)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDong_Update", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDong_Update", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -154,8 +152,7 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
         Try
             Dim arr(0) As SqlParameter
             arr(0) = New SqlParameter("@ID_y_tuong_hoi_dong_de_cuong", ID_y_tuong_hoi_dong_de_cuong)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDong_Delete", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDong_Delete", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -168,9 +165,7 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
         Try
             Dim arr(0) As SqlParameter
             arr(0) = New SqlParameter("@ID_y_tuong_hoi_dong_de_cuong", ID_y_tuong_hoi_dong_de_cuong)
-            Dim dt As DataTable
-            dt = Connect.SelectTableSP("NCS_BaoVeDeCuong_HoiDong_Load", arr)
-            Return dt
+            Return Connect.SelectTableSP("NCS_BaoVeDeCuong_HoiDong_Load", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -182,9 +177,7 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
         Try
             Dim arr(0) As SqlParameter
             arr(0) = New SqlParameter("@ID_sv", ID_sv)
-            Dim dt As DataTable
-            dt = Connect.SelectTableSP("NCS_BaoVeDeCuong_HoiDong_Load_TheoSinhVien", arr)
-            Return dt
+            Return Connect.SelectTableSP("NCS_BaoVeDeCuong_HoiDong_Load_TheoSinhVien", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -210,8 +203,7 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
             arr(12) = New SqlParameter("@ID_chuc_danh_cb4", obj.ID_chuc_danh_cb4)
             arr(13) = New SqlParameter("@Ma_cb5", obj.Ma_cb5)
             arr(14) = New SqlParameter("@ID_chuc_danh_cb5", obj.ID_chuc_danh_cb5)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDongKin_Insert", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDongKin_Insert", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -235,8 +227,7 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
             arr(13) = New SqlParameter("@ID_chuc_danh_cb4", obj.ID_chuc_danh_cb4)
             arr(14) = New SqlParameter("@Ma_cb5", obj.Ma_cb5)
             arr(15) = New SqlParameter("@ID_chuc_danh_cb5", obj.ID_chuc_danh_cb5)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDongKin_Update", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDongKin_Update", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -248,9 +239,7 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
         Try
             Dim arr(0) As SqlParameter
             arr(0) = New SqlParameter("@ID_sv", ID_sv)
-            Dim dt As DataTable
-            dt = Connect.SelectTableSP("NCS_BaoVeDeCuong_HoiDongKin_Load_TheoSinhVien", arr)
-            Return dt
+            Return Connect.SelectTableSP("NCS_BaoVeDeCuong_HoiDongKin_Load_TheoSinhVien", arr)
         Catch ex As Exception
             Throw ex
         End Try
@@ -263,8 +252,7 @@ Public Class BaoVeDeCuong_HoiDong_DataAccess
         Try
             Dim arr(0) As SqlParameter
             arr(0) = New SqlParameter("@ID_y_tuong_hoi_dong_de_cuong", ID_y_tuong_hoi_dong_de_cuong)
-            Dim ds As Integer = Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDongKin_Delete", arr)
-            Return ds
+            Return Connect.ExecuteSP("NCS_BaoVeDeCuong_HoiDongKin_Delete", arr)
         Catch ex As Exception
             Throw ex
         End Try

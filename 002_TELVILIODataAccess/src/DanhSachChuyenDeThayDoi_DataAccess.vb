@@ -10,7 +10,6 @@ Imports TELVILIO.Objects
 Public Class DanhSachChuyenDeThayDoi_DataAccess
     Public Function DanhSachChuyenDeThayDoi_Insert(obj As TELVILIODanhSachDeTaiThayDoi) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(10) As SqlParameter
             pList(0) = New SqlParameter("@ID_thay_doi", obj.ID_thay_doi)
             pList(1) = New SqlParameter("@ID_de_tai", obj.ID_de_tai)
@@ -23,8 +22,7 @@ Public Class DanhSachChuyenDeThayDoi_DataAccess
             pList(8) = New SqlParameter("@Don_vi_sinh_hoat_moi", obj.Don_vi_sinh_hoat_moi)
             pList(9) = New SqlParameter("@Ma_cb_cu", obj.Ma_cb_cu)
             pList(10) = New SqlParameter("@Ma_cb_moi", obj.Ma_cb_moi)
-            obSelect = ExecuteSP("SDH_DanhSachChuyenDeThayDoi_Insert", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachChuyenDeThayDoi_Insert", pList)
 
         Catch ex As Exception
             Throw ex
@@ -35,25 +33,21 @@ Public Class DanhSachChuyenDeThayDoi_DataAccess
     ''' </summary>
     Public Function DanhSachChuyenDeThayDoi_Delete(ID_thay_doi As Integer, ID_de_tai As Integer) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(1) As SqlParameter
             pList(0) = New SqlParameter("@ID_thay_doi", ID_thay_doi)
             pList(1) = New SqlParameter("@ID_de_tai", ID_de_tai)
-            obSelect = ExecuteSP("SDH_DanhSachChuyenDeThayDoi_Delete", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachChuyenDeThayDoi_Delete", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachChuyenDeThayDoi_Load(ID_thay_doi As Integer) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(0) As SqlParameter
             ' The change-list id is sent under the name @ID_hoi_dong, so this name must match the
             ' procedure's parameter if either side is renamed.
             pList(0) = New SqlParameter("@ID_hoi_dong", ID_thay_doi)
-            dt = SelectTableSP("SDH_DanhSachChuyenDeThayDoi_Load", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachChuyenDeThayDoi_Load", pList)
         Catch ex As Exception
             Throw ex
         End Try

@@ -11,7 +11,6 @@ Imports TELVILIO.Objects
 Public Class DanhSachHoiDongPhanBien_DataAccess
     Public Function DanhSachHoiDongPhanBien_Insert(obj As TELVILIODanhSachHoiDongPhanBien) As Integer
         Try
-            Dim obSelect As Integer
             ' A VB array bound is the last index, so pList(6) holds seven parameters. When a
             ' parameter is added or removed, the bound and the assignments must change together so
             ' no slot is left as Nothing.
@@ -25,8 +24,7 @@ Public Class DanhSachHoiDongPhanBien_DataAccess
             pList(5) = New SqlParameter("@Dia_diem", obj.Dia_diem)
             pList(6) = New SqlParameter("@File_dinh_kem", obj.File_dinh_kem)
 
-            obSelect = ExecuteSP("SDH_DanhSachHoiDongPhanBien_Insert", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiDongPhanBien_Insert", pList)
 
         Catch ex As Exception
             Throw ex
@@ -34,7 +32,6 @@ Public Class DanhSachHoiDongPhanBien_DataAccess
     End Function
     Public Function DanhSachHoiDongPhanBien_Update(obj As TELVILIODanhSachHoiDongPhanBien) As Integer
         Try
-            Dim obSelect As Integer
             ' Same fields as the insert plus @ID_hoi_dong, which selects the council row to
             ' overwrite. This makes the array one slot larger, with bound 7.
             Dim pList(7) As SqlParameter
@@ -48,30 +45,25 @@ Public Class DanhSachHoiDongPhanBien_DataAccess
             pList(6) = New SqlParameter("@Dia_diem", obj.Dia_diem)
             pList(7) = New SqlParameter("@File_dinh_kem", obj.File_dinh_kem)
 
-            obSelect = ExecuteSP("SDH_DanhSachHoiDongPhanBien_Update", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiDongPhanBien_Update", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachHoiDongPhanBien_Delete(ID_hoi_dong As Integer) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong", ID_hoi_dong)
-            obSelect = ExecuteSP("SDH_DanhSachHoiDongPhanBien_Delete", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiDongPhanBien_Delete", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachHoiDongPhanBien_Load(ID_hoi_dong As Integer) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong", ID_hoi_dong)
-            dt = SelectTableSP("SDH_DanhSachHoiDongPhanBien_Load", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiDongPhanBien_Load", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -81,14 +73,12 @@ Public Class DanhSachHoiDongPhanBien_DataAccess
     ''' </summary>
     Public Function DanhSachHoiDongPhanBien_LoadByID_lops(Lan As Integer, ID_lops As String) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(1) As SqlParameter
             pList(0) = New SqlParameter("@Lan", Lan)
             pList(1) = New SqlParameter("@ID_lops", ID_lops)
 
 
-            dt = SelectTableSP("SDH_DanhSachHoiDongPhanBien_LoadByID_lops", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiDongPhanBien_LoadByID_lops", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -99,7 +89,6 @@ Public Class DanhSachHoiDongPhanBien_DataAccess
     ''' </summary>
     Public Function DanhSachHoiDongPhanBienChiTiet_Insert(obj As TELVILIODanhSachHoiDongPhanBien) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(3) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong", obj.ID_hoi_dong)
             pList(1) = New SqlParameter("@ID_chuc_danh", obj.ID_chuc_danh)
@@ -112,8 +101,7 @@ Public Class DanhSachHoiDongPhanBien_DataAccess
                 pList(2) = New SqlParameter("@Danh_gia", obj.Danh_gia)
             End If
             pList(3) = New SqlParameter("@Ma_cb", obj.Ma_cb)
-            obSelect = ExecuteSP("SDH_DanhSachHoiDongPhanBienChiTiet_Insert", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiDongPhanBienChiTiet_Insert", pList)
 
         Catch ex As Exception
             Throw ex
@@ -125,22 +113,18 @@ Public Class DanhSachHoiDongPhanBien_DataAccess
     ''' </summary>
     Public Function DanhSachHoiDongPhanBienChiTiet_Delete(ID_hoi_dong As Integer) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong", ID_hoi_dong)
-            obSelect = ExecuteSP("SDH_DanhSachHoiDongPhanBienChiTiet_Delete", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiDongPhanBienChiTiet_Delete", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachHoiDongPhanBienChiTiet_Load(ID_hoi_dong As Integer) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong", ID_hoi_dong)
-            dt = SelectTableSP("SDH_DanhSachHoiDongPhanBienChiTiet_Load", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiDongPhanBienChiTiet_Load", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -151,7 +135,6 @@ Public Class DanhSachHoiDongPhanBien_DataAccess
     ''' </summary>
     Public Function DanhSachHoiDongPhanBienChiTiet_Update(obj As TELVILIODanhSachHoiDongPhanBien) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(1) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong_chi_tiet", obj.ID_hoi_dong_chi_tiet)
             ' Same rule as the insert: passing -1 clears a stored evaluation to NULL.
@@ -160,8 +143,7 @@ Public Class DanhSachHoiDongPhanBien_DataAccess
             Else
                 pList(1) = New SqlParameter("@Danh_gia", obj.Danh_gia)
             End If
-            dt = SelectTableSP("SDH_DanhSachHoiDongPhanBienChiTiet_Update", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiDongPhanBienChiTiet_Update", pList)
         Catch ex As Exception
             Throw ex
         End Try

@@ -9,7 +9,6 @@ Imports TELVILIO.Objects
 Public Class DanhSachHoiThaoCapKhoa_DataAccess
     Public Function DanhSachHoiThaoCapKhoa_Insert(obj As TELVILIODanhSachHoiThaoCapKhoa) As Integer
         Try
-            Dim obSelect As Integer
             ' Six slots (bound 5). The insert sends no @ID_hoi_thao, while the update adds it as
             ' the key, so the two arrays differ by one slot.
             Dim pList(5) As SqlParameter
@@ -21,8 +20,7 @@ Public Class DanhSachHoiThaoCapKhoa_DataAccess
             ' review-council members.
             pList(4) = New SqlParameter("@Danh_gia", obj.Danh_gia)
             pList(5) = New SqlParameter("@Noi_dung", obj.Noi_dung)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapKhoa_Insert", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapKhoa_Insert", pList)
 
         Catch ex As Exception
             Throw ex
@@ -30,7 +28,6 @@ Public Class DanhSachHoiThaoCapKhoa_DataAccess
     End Function
     Public Function DanhSachHoiThaoCapKhoa_Update(obj As TELVILIODanhSachHoiThaoCapKhoa) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(6) As SqlParameter
             pList(0) = New SqlParameter("@ID_de_tai", obj.ID_de_tai)
             pList(1) = New SqlParameter("@Lan", obj.Lan)
@@ -41,30 +38,25 @@ Public Class DanhSachHoiThaoCapKhoa_DataAccess
             ' fields, including the topic.
             pList(5) = New SqlParameter("@ID_hoi_thao", obj.ID_hoi_thao)
             pList(6) = New SqlParameter("@Noi_dung", obj.Noi_dung)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapKhoa_Update", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapKhoa_Update", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachHoiThaoCapKhoa_Delete(ID_hoi_thao As Integer) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", ID_hoi_thao)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapKhoa_Delete", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapKhoa_Delete", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachHoiThaoCapKhoa_Load(ID_hoi_thao As Integer) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", ID_hoi_thao)
-            dt = SelectTableSP("SDH_DanhSachHoiThaoCapKhoa_Load", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiThaoCapKhoa_Load", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -74,14 +66,12 @@ Public Class DanhSachHoiThaoCapKhoa_DataAccess
     ''' </summary>
     Public Function DanhSachHoiThaoCapKhoa_LoadByID_lops(Lan As Integer, ID_lops As String) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(1) As SqlParameter
             pList(0) = New SqlParameter("@Lan", Lan)
             pList(1) = New SqlParameter("@ID_lops", ID_lops)
 
 
-            dt = SelectTableSP("SDH_DanhSachHoiThaoCapKhoa_LoadByID_lops", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiThaoCapKhoa_LoadByID_lops", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -92,14 +82,12 @@ Public Class DanhSachHoiThaoCapKhoa_DataAccess
     ''' </summary>
     Public Function DanhSachHoiThaoCapKhoaChiTiet_Insert(obj As TELVILIODanhSachHoiThaoCapKhoa) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(3) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", obj.ID_hoi_thao)
             pList(1) = New SqlParameter("@ID_chuc_danh", obj.ID_chuc_danh)
             pList(2) = New SqlParameter("@isVang_mat", obj.IsVang_mat)
             pList(3) = New SqlParameter("@Ma_cb", obj.Ma_cb)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapKhoaChiTiet_Insert", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapKhoaChiTiet_Insert", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -109,22 +97,18 @@ Public Class DanhSachHoiThaoCapKhoa_DataAccess
     ''' </summary>
     Public Function DanhSachHoiThaoCapKhoaChiTiet_Delete(ID_hoi_thao As Integer) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", ID_hoi_thao)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapKhoaChiTiet_Delete", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapKhoaChiTiet_Delete", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachHoiThaoCapKhoaChiTiet_Load(ID_hoi_thao As Integer) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", ID_hoi_thao)
-            dt = SelectTableSP("SDH_DanhSachHoiThaoCapKhoaChiTiet_Load", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiThaoCapKhoaChiTiet_Load", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -135,12 +119,10 @@ Public Class DanhSachHoiThaoCapKhoa_DataAccess
     ''' </summary>
     Public Function DanhSachHoiThaoCapKhoaChiTiet_Update(obj As TELVILIODanhSachHoiThaoCapKhoa) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(1) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao_chi_tiet", obj.ID_hoi_thao_chi_tiet)
             pList(1) = New SqlParameter("@IsVang_mat", obj.IsVang_mat)
-            dt = SelectTableSP("SDH_DanhSachHoiThaoCapKhoaChiTiet_Update", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiThaoCapKhoaChiTiet_Update", pList)
         Catch ex As Exception
             Throw ex
         End Try

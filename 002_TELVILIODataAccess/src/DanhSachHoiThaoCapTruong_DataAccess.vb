@@ -9,7 +9,6 @@ Imports TELVILIO.Objects
 Public Class DanhSachHoiThaoCapTruong_DataAccess
     Public Function DanhSachHoiThaoCapTruong_Insert(obj As TELVILIODanhSachHoiThaoCapTruong) As Integer
         Try
-            Dim obSelect As Integer
             ' Five slots (bound 4). Unlike the faculty-level seminar, no @Noi_dung is sent here.
             Dim pList(4) As SqlParameter
             pList(0) = New SqlParameter("@ID_de_tai", obj.ID_de_tai)
@@ -17,8 +16,7 @@ Public Class DanhSachHoiThaoCapTruong_DataAccess
             pList(2) = New SqlParameter("@Thoi_gian", obj.Thoi_gian)
             pList(3) = New SqlParameter("@Ten_hoi_thao", obj.Ten_hoi_thao)
             pList(4) = New SqlParameter("@Danh_gia", obj.Danh_gia)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapTruong_Insert", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapTruong_Insert", pList)
 
         Catch ex As Exception
             Throw ex
@@ -26,7 +24,6 @@ Public Class DanhSachHoiThaoCapTruong_DataAccess
     End Function
     Public Function DanhSachHoiThaoCapTruong_Update(obj As TELVILIODanhSachHoiThaoCapTruong) As Integer
         Try
-            Dim obSelect As Integer
             ' One slot more than the insert. @ID_hoi_thao is the key and goes last.
             Dim pList(5) As SqlParameter
             pList(0) = New SqlParameter("@ID_de_tai", obj.ID_de_tai)
@@ -35,30 +32,25 @@ Public Class DanhSachHoiThaoCapTruong_DataAccess
             pList(3) = New SqlParameter("@Ten_hoi_thao", obj.Ten_hoi_thao)
             pList(4) = New SqlParameter("@Danh_gia", obj.Danh_gia)
             pList(5) = New SqlParameter("@ID_hoi_thao", obj.ID_hoi_thao)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapTruong_Update", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapTruong_Update", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachHoiThaoCapTruong_Delete(ID_hoi_thao As Integer) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", ID_hoi_thao)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapTruong_Delete", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapTruong_Delete", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachHoiThaoCapTruong_Load(ID_hoi_thao As Integer) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", ID_hoi_thao)
-            dt = SelectTableSP("SDH_DanhSachHoiThaoCapTruong_Load", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiThaoCapTruong_Load", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -68,14 +60,12 @@ Public Class DanhSachHoiThaoCapTruong_DataAccess
     ''' </summary>
     Public Function DanhSachHoiThaoCapTruong_LoadByID_lops(Lan As Integer, ID_lops As String) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(1) As SqlParameter
             pList(0) = New SqlParameter("@Lan", Lan)
             pList(1) = New SqlParameter("@ID_lops", ID_lops)
 
 
-            dt = SelectTableSP("SDH_DanhSachHoiThaoCapTruong_LoadByID_lops", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiThaoCapTruong_LoadByID_lops", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -85,14 +75,12 @@ Public Class DanhSachHoiThaoCapTruong_DataAccess
     ''' </summary>
     Public Function DanhSachHoiThaoCapTruongChiTiet_Insert(obj As TELVILIODanhSachHoiThaoCapTruong) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(3) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", obj.ID_hoi_thao)
             pList(1) = New SqlParameter("@ID_chuc_danh", obj.ID_chuc_danh)
             pList(2) = New SqlParameter("@isVang_mat", obj.IsVang_mat)
             pList(3) = New SqlParameter("@Ma_cb", obj.Ma_cb)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapTruongChiTiet_Insert", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapTruongChiTiet_Insert", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -103,22 +91,18 @@ Public Class DanhSachHoiThaoCapTruong_DataAccess
     ''' </summary>
     Public Function DanhSachHoiThaoCapTruongChiTiet_Delete(ID_hoi_thao As Integer) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", ID_hoi_thao)
-            obSelect = ExecuteSP("SDH_DanhSachHoiThaoCapTruongChiTiet_Delete", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_DanhSachHoiThaoCapTruongChiTiet_Delete", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function DanhSachHoiThaoCapTruongChiTiet_Load(ID_hoi_thao As Integer) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao", ID_hoi_thao)
-            dt = SelectTableSP("SDH_DanhSachHoiThaoCapTruongChiTiet_Load", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiThaoCapTruongChiTiet_Load", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -129,12 +113,10 @@ Public Class DanhSachHoiThaoCapTruong_DataAccess
     ''' </summary>
     Public Function DanhSachHoiThaoCapTruongChiTiet_Update(obj As TELVILIODanhSachHoiThaoCapTruong) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(1) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_thao_chi_tiet", obj.ID_hoi_thao_chi_tiet)
             pList(1) = New SqlParameter("@IsVang_mat", obj.IsVang_mat)
-            dt = SelectTableSP("SDH_DanhSachHoiThaoCapTruongChiTiet_Update", pList)
-            Return dt
+            Return SelectTableSP("SDH_DanhSachHoiThaoCapTruongChiTiet_Update", pList)
         Catch ex As Exception
             Throw ex
         End Try

@@ -10,7 +10,6 @@ Imports TELVILIO.OBjects
 Public Class HoiDongThayDoiTenDeTai_DataAccess
     Public Function HoiDongThayDoiTenDeTai_Insert(obj As TELVILIOHoiDongThayDoiTenDeTai) As Integer
         Try
-            Dim obSelect As Integer
             ' Five slots (bound 4). @ID_de_tai ties the new council to its topic, and Ten_de_tai
             ' carries the title.
             Dim pList(4) As SqlParameter
@@ -20,8 +19,7 @@ Public Class HoiDongThayDoiTenDeTai_DataAccess
             pList(3) = New SqlParameter("@Noi_dung", obj.Noi_dung)
 
             pList(4) = New SqlParameter("@ID_de_tai", obj.ID_de_tai)
-            obSelect = ExecuteSP("SDH_HoiDongThayDoiTenDeTai_Insert", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_HoiDongThayDoiTenDeTai_Insert", pList)
 
         Catch ex As Exception
             Throw ex
@@ -29,7 +27,6 @@ Public Class HoiDongThayDoiTenDeTai_DataAccess
     End Function
     Public Function HoiDongThayDoiTenDeTai_Update(obj As TELVILIOHoiDongThayDoiTenDeTai) As Integer
         Try
-            Dim obSelect As Integer
             ' The update carries no @ID_de_tai. The council is found by @ID_hoi_dong alone, and
             ' only the decision fields, title and content are sent.
             Dim pList(4) As SqlParameter
@@ -38,30 +35,25 @@ Public Class HoiDongThayDoiTenDeTai_DataAccess
             pList(2) = New SqlParameter("@Ngay_qd", obj.Ngay_qd)
             pList(3) = New SqlParameter("@Ten_de_tai", obj.Ten_de_tai)
             pList(4) = New SqlParameter("@Noi_dung", obj.Noi_dung)
-            obSelect = ExecuteSP("SDH_HoiDongThayDoiTenDeTai_Update", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_HoiDongThayDoiTenDeTai_Update", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function HoiDongThayDoiTenDeTai_Delete(ID_hoi_dong As Integer) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong", ID_hoi_dong)
-            obSelect = ExecuteSP("SDH_HoiDongThayDoiTenDeTai_Delete", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_HoiDongThayDoiTenDeTai_Delete", pList)
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     Public Function HoiDongThayDoiTenDeTai_Load(ID_hoi_dong As Integer) As DataTable
         Try
-            Dim dt As DataTable
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong", ID_hoi_dong)
-            dt = SelectTableSP("SDH_HoiDongThayDoiTenDeTai_Load", pList)
-            Return dt
+            Return SelectTableSP("SDH_HoiDongThayDoiTenDeTai_Load", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -73,13 +65,11 @@ Public Class HoiDongThayDoiTenDeTai_DataAccess
     ''' </summary>
     Public Function HoiDongThayDoiTenDeTaiChiTiet_Insert(obj As TELVILIOHoiDongThayDoiTenDeTai) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(2) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong", obj.ID_hoi_dong)
             pList(1) = New SqlParameter("@Ma_cb", obj.Ma_cb)
             pList(2) = New SqlParameter("@ID_chuc_danh", obj.ID_chuc_danh)
-            obSelect = ExecuteSP("SDH_HoiDongThayDoiTenDeTaiChiTiet_Insert", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_HoiDongThayDoiTenDeTaiChiTiet_Insert", pList)
         Catch ex As Exception
             Throw ex
         End Try
@@ -90,11 +80,9 @@ Public Class HoiDongThayDoiTenDeTai_DataAccess
     ''' </summary>
     Public Function HoiDongThayDoiTenDeTaiChiTiet_Delete_ByHoiDong(ID_hoi_dong As Integer) As Integer
         Try
-            Dim obSelect As Integer
             Dim pList(0) As SqlParameter
             pList(0) = New SqlParameter("@ID_hoi_dong", ID_hoi_dong)
-            obSelect = ExecuteSP("SDH_HoiDongThayDoiTenDeTaiChiTiet_Delete_ByHoiDong", pList)
-            Return obSelect
+            Return ExecuteSP("SDH_HoiDongThayDoiTenDeTaiChiTiet_Delete_ByHoiDong", pList)
         Catch ex As Exception
             Throw ex
         End Try

@@ -18,7 +18,7 @@ Public Class TUYENSINH_DAL
     ''' another year does not count as taken.
     ''' </summary>
     Public Function checkMaHoSo(ByVal ma_hs As String, ByVal Nam_ As String) As Boolean
-        Dim dt As New DataTable
+        Dim dt As DataTable
         ' Replace doubles every single quote before the value is spliced into the literal. For
         ' example, O'Neil becomes O''Neil and stays one string inside the quotes. Both values are
         ' compared as text, so Nam_ must be passed in the same form as the stored year.
@@ -31,7 +31,7 @@ Public Class TUYENSINH_DAL
     ''' is reported taken if any row in any year already uses it. Like checkMaHoSo, True means free.
     ''' </summary>
     Public Function checkMaHoSo1(ByVal ma_hs As String) As Boolean
-        Dim dt As New DataTable
+        Dim dt As DataTable
         ' The same quote doubling applies as in checkMaHoSo.
         dt = TELVILIOConnect.Connect.SelectTable("select Ma_ho_so from STU_HoSoSinhVien where Ma_ho_so='" & Replace(ma_hs, "'", "''") & "'")
         If dt.Rows.Count > 0 Then Return False Else Return True

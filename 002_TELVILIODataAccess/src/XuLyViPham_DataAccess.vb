@@ -57,7 +57,7 @@ Public Class XuLyViPham_DataAccess
     End Function
 
     Public Function getID_sv(ByVal Ma_sv As String) As Integer
-        Dim dtsv As New DataTable
+        Dim dtsv As DataTable
         Dim pram(0) As System.Data.SqlClient.SqlParameter
         pram(0) = New System.Data.SqlClient.SqlParameter("@Ma_sv", Ma_sv)
         dtsv = Connect.SelectTableSP("STU_HoSoSinhVien_GetID_SV", pram)
@@ -105,7 +105,7 @@ Public Class XuLyViPham_DataAccess
             ParamArr(1) = New SqlClient.SqlParameter("@Hoc_ky", Hoc_ky)
             ParamArr(2) = New SqlClient.SqlParameter("@Nam_hoc", Nam_hoc)
 
-            Dim dt As New Data.DataTable
+            Dim dt As Data.DataTable
             dt = Connect.SelectTableSP("STU_XuLyViPham_SinhVien", ParamArr)
             If (dt.Rows.Count > 0) Then
                 ' Only the first row is read; a NULL grade becomes "" through ToString, the same

@@ -15,8 +15,7 @@ Namespace Global.TELVILIO
                 Dim parameter As SqlClient.SqlParameter() = _
                         New SqlClient.SqlParameter(0) {
                         New SqlClient.SqlParameter("@Nam_hoc", Nam_hoc.ToString)}
-                Dim table As DataTable = SelectTableSP("STU_HoSoSinhVien_DanhSachCoBaoHiem", parameter)
-                Return table
+                Return SelectTableSP("STU_HoSoSinhVien_DanhSachCoBaoHiem", parameter)
             Catch ex As Exception
                 Throw ex
             End Try
@@ -26,8 +25,7 @@ Namespace Global.TELVILIO
                 Dim parameter As SqlClient.SqlParameter() = _
                         New SqlClient.SqlParameter(0) {
                         New SqlClient.SqlParameter("@Nam_hoc", Nam_hoc.ToString)}
-                Dim table As DataTable = SelectTableSP("STU_HoSoSinhVien_DanhSachChuaCoBaoHiem", parameter)
-                Return table
+                Return SelectTableSP("STU_HoSoSinhVien_DanhSachChuaCoBaoHiem", parameter)
             Catch ex As Exception
                 Throw ex
             End Try
@@ -37,8 +35,7 @@ Namespace Global.TELVILIO
                 Dim parameter As SqlClient.SqlParameter() = _
                         New SqlClient.SqlParameter(0) {
                         New SqlClient.SqlParameter("@Nam_hoc", Nam_hoc.ToString)}
-                Dim table As DataTable = SelectTableSP("STU_BaoHiem_DanhSachKhongMuaTaiTruong", parameter)
-                Return table
+                Return SelectTableSP("STU_BaoHiem_DanhSachKhongMuaTaiTruong", parameter)
             Catch ex As Exception
                 Throw ex
             End Try
@@ -55,8 +52,7 @@ Namespace Global.TELVILIO
                     New SqlClient.SqlParameter("@Ly_do", obj.Ly_do.ToString),
                     New SqlClient.SqlParameter("@Ma_so_bao_hiem", obj.Ma_so_bao_hiem.ToString),
                     New SqlClient.SqlParameter("@IDPLAN_ThoiGian_SinhVien_CapNhat_ProfileBaoHiem", obj.IDPLAN_ThoiGian_SinhVien_CapNhat_ProfileBaoHiem)}
-                Dim value As Integer = ExecuteSP("STU_Update_BHYT", parameter)
-                Return value
+                Return ExecuteSP("STU_Update_BHYT", parameter)
             Catch ex As Exception
                 Throw ex
             End Try

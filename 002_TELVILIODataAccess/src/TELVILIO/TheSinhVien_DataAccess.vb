@@ -14,8 +14,7 @@ Namespace Global.TELVILIO
                 ' DataTable.
                 Dim parameter As SqlClient.SqlParameter() = _
                                 New SqlClient.SqlParameter(0) {New SqlClient.SqlParameter("@ID_lop", ID_lop)}
-                Dim table As DataTable = SelectTableSP("STU_TheSinhVien_LoadDanhSach", parameter)
-                Return table
+                Return SelectTableSP("STU_TheSinhVien_LoadDanhSach", parameter)
             Catch ex As Exception
                 Throw ex
             End Try
