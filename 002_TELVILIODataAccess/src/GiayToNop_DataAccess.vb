@@ -40,10 +40,7 @@ Public Class GiayToNop_DataAccess
     Public Function Insert_GiayToNop(ByVal obj As TELVILIO.Objects.TELVILIOHoSoNop) As Integer
         Try
             Dim arrSqlParam(7) As SqlClient.SqlParameter
-            ' ID_giay_to is read through the TELVILIOLoaiGiayTo type. DirectCast throws
-            ' InvalidCastException if obj is not of that type, and a Nothing obj raises
-            ' NullReferenceException here.
-            arrSqlParam(0) = New SqlClient.SqlParameter("@ID_giay_to", DirectCast(obj, TELVILIO.Objects.TELVILIOLoaiGiayTo).ID_giay_to)
+            arrSqlParam(0) = New SqlClient.SqlParameter("@ID_giay_to", obj.ID_giay_to)
             arrSqlParam(1) = New SqlClient.SqlParameter("@Ghi_chu_nop", obj.Ghi_chu_nop)
             arrSqlParam(2) = New SqlClient.SqlParameter("@Ghi_chu_tra", obj.Ghi_chu_tra)
             arrSqlParam(3) = New SqlClient.SqlParameter("@Da_tra", obj.Da_tra)
@@ -70,7 +67,7 @@ Public Class GiayToNop_DataAccess
             ' ID_sv comes first here but last in Insert_GiayToNop. When editing either list,
             ' keep each @ name paired with its own value.
             arrSqlParam(0) = New SqlClient.SqlParameter("@ID_sv", obj.ID_sv)
-            arrSqlParam(1) = New SqlClient.SqlParameter("@ID_giay_to", DirectCast(obj, TELVILIO.Objects.TELVILIOLoaiGiayTo).ID_giay_to)
+            arrSqlParam(1) = New SqlClient.SqlParameter("@ID_giay_to", obj.ID_giay_to)
             arrSqlParam(2) = New SqlClient.SqlParameter("@Ghi_chu_nop", obj.Ghi_chu_nop)
             arrSqlParam(3) = New SqlClient.SqlParameter("@Ghi_chu_tra", obj.Ghi_chu_tra)
             arrSqlParam(4) = New SqlClient.SqlParameter("@Da_tra", obj.Da_tra)

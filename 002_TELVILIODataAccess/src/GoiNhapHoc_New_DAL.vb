@@ -284,9 +284,7 @@ Public Class GoiNhapHoc_New_DAL
     Public Function Insert_HoSoNop(ByVal obj As TELVILIOHoSoNop) As Integer
         Try
             Dim param(7) As SqlParameter
-            ' ID_giay_to is read after converting obj to TELVILIOLoaiGiayTo. Any object passed here
-            ' must support that conversion, or CType throws before the procedure runs.
-            param(0) = New SqlParameter("@ID_giay_to", CType(obj, TELVILIOLoaiGiayTo).ID_giay_to)
+            param(0) = New SqlParameter("@ID_giay_to", obj.ID_giay_to)
             param(1) = New SqlParameter("@Ghi_chu_nop", obj.Ghi_chu_nop)
             param(2) = New SqlParameter("@Ghi_chu_tra", obj.Ghi_chu_tra)
             param(3) = New SqlParameter("@Da_tra", obj.Da_tra)
@@ -312,7 +310,7 @@ Public Class GoiNhapHoc_New_DAL
             param(0) = New SqlParameter("@ID_sv", obj.ID_sv)
             ' The key is the pair ID_sv and ID_giay_to, the same pair that CheckExist_HoSoNop and
             ' Delete_HoSoNop use.
-            param(1) = New SqlParameter("@ID_giay_to", CType(obj, TELVILIOLoaiGiayTo).ID_giay_to)
+            param(1) = New SqlParameter("@ID_giay_to", obj.ID_giay_to)
             param(2) = New SqlParameter("@Ghi_chu_nop", obj.Ghi_chu_nop)
             param(3) = New SqlParameter("@Ghi_chu_tra", obj.Ghi_chu_tra)
             param(4) = New SqlParameter("@Da_tra", obj.Da_tra)

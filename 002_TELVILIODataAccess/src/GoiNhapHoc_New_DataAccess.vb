@@ -197,9 +197,7 @@ Public Class GoiNhapHoc_New_DataAccess
     Public Function Insert_HoSoNop(ByVal obj As TELVILIO.Objects.TELVILIOHoSoNop) As Integer
         Try
             Dim Params(7) As SqlParameter
-            ' ID_giay_to is read through the TELVILIOLoaiGiayTo view of obj. If that conversion
-            ' fails, CType throws before any database call.
-            Params(0) = New SqlParameter("@ID_giay_to", CType(obj, TELVILIO.Objects.TELVILIOLoaiGiayTo).ID_giay_to)
+            Params(0) = New SqlParameter("@ID_giay_to", obj.ID_giay_to)
             Params(1) = New SqlParameter("@Ghi_chu_nop", obj.Ghi_chu_nop)
             Params(2) = New SqlParameter("@Ghi_chu_tra", obj.Ghi_chu_tra)
             Params(3) = New SqlParameter("@Da_tra", obj.Da_tra)
@@ -225,7 +223,7 @@ Public Class GoiNhapHoc_New_DataAccess
         Try
             Dim Params(7) As SqlParameter
             Params(0) = New SqlParameter("@ID_sv", obj.ID_sv)
-            Params(1) = New SqlParameter("@ID_giay_to", CType(obj, TELVILIO.Objects.TELVILIOLoaiGiayTo).ID_giay_to)
+            Params(1) = New SqlParameter("@ID_giay_to", obj.ID_giay_to)
             Params(2) = New SqlParameter("@Ghi_chu_nop", obj.Ghi_chu_nop)
             Params(3) = New SqlParameter("@Ghi_chu_tra", obj.Ghi_chu_tra)
             Params(4) = New SqlParameter("@Da_tra", obj.Da_tra)

@@ -5,8 +5,8 @@ Imports System.Data.SqlClient
 Imports System.Data.OracleClient
 
 ''' <summary>
-''' Data access for dormitory rooms. Methods that test gDBType build SqlParameter when it is 0 and
-''' OracleParameter for any other value. Both branches call the same procedure name.
+''' Data access for dormitory rooms. Methods that test gDBType build SqlParameter when it is SqlClient
+''' and OracleParameter for any other value. Both branches call the same procedure name.
 ''' </summary>
 Public Class PhongHocKyTucXa_DAL
     Public Function Load_PhongKyTucXa_List() As DataTable
@@ -48,7 +48,7 @@ Public Class PhongHocKyTucXa_DAL
     End Function
     Public Function Load_PhongHoc_List_User(ByVal UserID As Integer) As DataTable
         Try
-            If gDBType = 0 Then
+            If gDBType = Enum_DBType.SqlClient Then
                 Dim list(0) As SqlParameter
                 list(0) = New SqlParameter("@UserID", UserID)
                 Return Connect.SelectTableSP("STU_PhongKyTucXa_Load_List_User", list)
@@ -67,7 +67,7 @@ Public Class PhongHocKyTucXa_DAL
     ''' </summary>
     Public Function Insert_PhongKyTucXa(ByVal obj As PhongKyTucXa) As Integer
         Try
-            If gDBType = 0 Then
+            If gDBType = Enum_DBType.SqlClient Then
                 Dim list(6) As SqlParameter
                 list(0) = New SqlParameter("@ID_co_so", obj.ID_co_so)
                 list(1) = New SqlParameter("@ID_nha_ktx", obj.ID_nha_ktx)
@@ -98,7 +98,7 @@ Public Class PhongHocKyTucXa_DAL
     ''' </summary>
     Public Function Update_PhongKyTucXa(ByVal obj As PhongKyTucXa, ByVal ID_phong_ktx As Integer) As Integer
         Try
-            If gDBType = 0 Then
+            If gDBType = Enum_DBType.SqlClient Then
                 ' Eight slots, indexes 0 to 7. The key sits at index 1, between ID_co_so and
                 ' ID_nha_ktx.
                 Dim list(7) As SqlParameter
@@ -129,7 +129,7 @@ Public Class PhongHocKyTucXa_DAL
     End Function
     Public Function Delete_PhongKyTucXa(ByVal ID_phong_ktx As Integer) As Integer
         Try
-            If gDBType = 0 Then
+            If gDBType = Enum_DBType.SqlClient Then
                 ' A single parameter object, not an array, is handed to ExecuteSP here.
                 Dim list As SqlParameter
                 list = New SqlParameter("@ID_phong_ktx", ID_phong_ktx)
@@ -150,7 +150,7 @@ Public Class PhongHocKyTucXa_DAL
     Public Function CheckExist_TenPhongKyTucXa(ByVal ID_co_so As Integer, ByVal ID_nha As Integer, ByVal ID_tang As Integer, ByVal So_phong As String) As Boolean
         Try
             Dim dt As DataTable
-            If gDBType = 0 Then
+            If gDBType = Enum_DBType.SqlClient Then
                 Dim list(3) As SqlParameter
                 list(0) = New SqlParameter("@ID_co_so", ID_co_so)
                 list(1) = New SqlParameter("@ID_nha_ktx", ID_nha)

@@ -6,7 +6,7 @@ Imports TELVILIO.Objects
 Imports TELVILIOConnect
 ''' <summary>
 ''' Data access for applicant records. Methods that branch on gDBType send SqlClient parameters when
-''' it is 0 and OracleClient parameters for any other value. Methods with no branch always build
+''' it is SqlClient and OracleClient parameters for any other value. Methods with no branch always build
 ''' SqlParameter arrays, whatever gDBType holds.
 ''' </summary>
 Public Class TUYENSINH_DAL
@@ -155,7 +155,7 @@ Public Class TUYENSINH_DAL
     Public Function Insert_HoSoTemp_TuyenSinh(ByVal obj As HoSo) As Integer
         Try
 
-            If gDBType = 0 Then
+            If gDBType = Enum_DBType.SqlClient Then
                 ' Bound 41 means 42 parameters, indices 0 through 41.
                 Dim arrParSQL(41) As SqlParameter
                 arrParSQL(0) = New SqlParameter("@Ma_ho_so", obj.Ma_ho_so)
@@ -504,7 +504,7 @@ Public Class TUYENSINH_DAL
     ''' </summary>
     Public Function Delete_HoSoTemp(ByVal ID_sv As Integer) As Integer
         Try
-            If gDBType = 0 Then
+            If gDBType = Enum_DBType.SqlClient Then
                 Dim arrParSQL(0) As SqlParameter
                 arrParSQL(0) = New SqlParameter("@ID_sv", ID_sv)
                 Return TELVILIOConnect.Connect.ExecuteSP("STU_HoSoSinhVienTemp_Delete", arrParSQL)
@@ -524,7 +524,7 @@ Public Class TUYENSINH_DAL
     ''' </summary>
     Public Function Delete_HoSo(ByVal ID_sv As Integer) As Integer
         Try
-            If gDBType = 0 Then
+            If gDBType = Enum_DBType.SqlClient Then
                 Dim arrParSQL(0) As SqlParameter
                 arrParSQL(0) = New SqlParameter("@ID_sv", ID_sv)
                 Return TELVILIOConnect.Connect.ExecuteSP("STU_HoSoSinhVien_Delete", arrParSQL)
@@ -544,7 +544,7 @@ Public Class TUYENSINH_DAL
     ''' </summary>
     Public Function Load_HoSo_SinhVien(ByVal ID_sv As Integer) As DataTable
         Try
-            If gDBType = 0 Then
+            If gDBType = Enum_DBType.SqlClient Then
                 Dim arrParSQL(0) As SqlParameter
                 arrParSQL(0) = New SqlParameter("@ID_sv", ID_sv)
                 Return TELVILIOConnect.Connect.SelectTableSP("STU_ThongTinSinhVien_Temp_Load", arrParSQL)
