@@ -17,12 +17,12 @@ Public Class TUYENSINH_DAL
     ''' for this Nam_nhap_hoc. The check is scoped to one intake year, so the same code under
     ''' another year does not count as taken.
     ''' </summary>
-    Public Function checkMaHoSo(ByVal ma_hs As String, ByVal Nam_ As String) As Boolean
+    Public Function checkMaHoSo(ByVal ma_hs As String, ByVal Nam_nhap_hoc As String) As Boolean
         Dim dt As DataTable
         ' Replace doubles every single quote before the value is spliced into the literal. For
         ' example, O'Neil becomes O''Neil and stays one string inside the quotes. Both values are
-        ' compared as text, so Nam_ must be passed in the same form as the stored year.
-        dt = TELVILIOConnect.Connect.SelectTable("select Ma_ho_so from STU_HoSoSinhVienTemp where Nam_nhap_hoc='" & Replace(Nam_, "'", "''") & "' AND  Ma_ho_so='" & Replace(ma_hs, "'", "''") & "'")
+        ' compared as text, so Nam_nhap_hoc must be passed in the same form as the stored year.
+        dt = TELVILIOConnect.Connect.SelectTable("select Ma_ho_so from STU_HoSoSinhVienTemp where Nam_nhap_hoc='" & Replace(Nam_nhap_hoc, "'", "''") & "' AND  Ma_ho_so='" & Replace(ma_hs, "'", "''") & "'")
         ' Zero rows gives True. One or more rows gives False, and duplicates give the same False.
         If dt.Rows.Count > 0 Then Return False Else Return True
     End Function
